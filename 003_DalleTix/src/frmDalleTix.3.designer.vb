@@ -1,0 +1,54 @@
+Partial Class frmDalleTix
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnHybridTrip As System.Windows.Forms.Button
+    Friend WithEvents btnHold As System.Windows.Forms.Button
+    Friend WithEvents btnTripOnCapture As System.Windows.Forms.Button
+    Friend WithEvents btnReturn As System.Windows.Forms.Button
+    Friend WithEvents btnTripOnTime As System.Windows.Forms.Button
+    Friend WithEvents btnCallSub As System.Windows.Forms.Button
+    Friend WithEvents btnPosTrip As System.Windows.Forms.Button
+    Friend WithEvents btnBranchIf As System.Windows.Forms.Button
+    Friend WithEvents btnInputTrip As System.Windows.Forms.Button
+    Friend WithEvents btnBranchTo As System.Windows.Forms.Button
+    Friend WithEvents gbIO As System.Windows.Forms.GroupBox
+    Friend WithEvents btnAttenOut As System.Windows.Forms.Button
+    Friend WithEvents btnConfigAnalog As System.Windows.Forms.Button
+    Friend WithEvents btnConfigOutputs As System.Windows.Forms.Button
+    Friend WithEvents btnSetOutputs As System.Windows.Forms.Button
+    Friend WithEvents btnConfigInputs As System.Windows.Forms.Button
+    Friend WithEvents gbMotion As System.Windows.Forms.GroupBox
+    Friend WithEvents btnEncoder As System.Windows.Forms.Button
+    Friend WithEvents btnHoming As System.Windows.Forms.Button
+    Friend WithEvents btnSetPosition As System.Windows.Forms.Button
+    Friend WithEvents btnSlew As System.Windows.Forms.Button
+    Friend WithEvents btnMovToPos As System.Windows.Forms.Button
+    Friend WithEvents gbGlobal As System.Windows.Forms.GroupBox
+    Friend WithEvents btnUserVariables As System.Windows.Forms.Button
+    Friend WithEvents btnGlobal_IO As System.Windows.Forms.Button
+    Friend WithEvents btnMotionVariables As System.Windows.Forms.Button
+    Friend WithEvents pnlConfigAssistant As System.Windows.Forms.Panel
+    Friend WithEvents btnMAM_AttenOut As System.Windows.Forms.Button
+    Friend WithEvents btnMAM_HMT As System.Windows.Forms.Button
+    Friend WithEvents btnMAM_Print As System.Windows.Forms.Button
+    Friend WithEvents btnMAM_Analog As System.Windows.Forms.Button
+    Friend WithEvents btnMAM_Counters As System.Windows.Forms.Button
+    Friend WithEvents btnMAM_Slew As System.Windows.Forms.Button
+    Friend WithEvents btnMAM_IO As System.Windows.Forms.Button
+    Friend WithEvents btnMAMMotionVariables As System.Windows.Forms.Button
+    Friend WithEvents tssReMap As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuRemapDrive As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuMotionAnalyzer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tssTerminalUtilities As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuPrintRamViewer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGraphic As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuText As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPrintRamVwrPreview As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGraphicPreview As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTextPreview As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tssRamViewerSep As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuShaftFlatPos As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuMotorPWMSettings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuUtilities As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPulseAndDir As System.Windows.Forms.ToolStripMenuItem
+End Class

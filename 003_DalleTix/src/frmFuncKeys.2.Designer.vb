@@ -1,0 +1,57 @@
+Partial Class frmFuncKeys
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label1 As Label
+    Friend WithEvents gbxCaptions As GroupBox
+    Friend WithEvents txtF4Caption As TextBox
+    Friend WithEvents txtF3Caption As TextBox
+    Friend WithEvents txtF2Caption As TextBox
+    Friend WithEvents txtF1Caption As TextBox
+    Friend WithEvents txtF0Caption As TextBox
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents gbxContents As GroupBox
+    Friend WithEvents txtF4Contents As TextBox
+    Friend WithEvents txtF3Contents As TextBox
+    Friend WithEvents txtF2Contents As TextBox
+    Friend WithEvents txtF1Contents As TextBox
+    Friend WithEvents txtF0Contents As TextBox
+    Friend WithEvents btnGroup As Button
+    Friend WithEvents txtGroupName As TextBox
+    Friend WithEvents btnDone As Button
+    Friend WithEvents btnCancel As Button
+    Friend WithEvents lblMore As Label
+    Friend WithEvents mnuContents As ContextMenuStrip
+    Friend WithEvents ctlc As ToolStripMenuItem
+    Friend WithEvents bell As ToolStripMenuItem
+    Friend WithEvents tab As ToolStripMenuItem
+    Friend WithEvents lf As ToolStripMenuItem
+    Friend WithEvents cr As ToolStripMenuItem
+    Friend WithEvents esc As ToolStripMenuItem
+    Friend WithEvents pause1000 As ToolStripMenuItem
+    Friend WithEvents pause50 As ToolStripMenuItem
+    Friend WithEvents pause As ToolStripMenuItem
+    Friend WithEvents repeat As ToolStripMenuItem
+    Friend WithEvents capton As ToolStripMenuItem
+    Friend WithEvents capoff As ToolStripMenuItem
+    Friend WithEvents funckey As ToolStripMenuItem
+    Friend WithEvents tmron As ToolStripMenuItem
+    Friend WithEvents tmroff As ToolStripMenuItem
+    Friend WithEvents cksum As ToolStripMenuItem
+    Friend WithEvents var As ToolStripMenuItem
+    Friend WithEvents tvwFunctionGroups As TreeView
+    Friend WithEvents btnBrowse As Button
+    Friend WithEvents crlf As ToolStripMenuItem
+    Friend WithEvents mnuTreeCopy As ContextMenuStrip
+    Friend WithEvents cpygrp As ToolStripMenuItem
+    Friend WithEvents cpyfunckey As ToolStripMenuItem
+    Friend WithEvents cpycptn As ToolStripMenuItem
+    Friend WithEvents cpycnt As ToolStripMenuItem
+    Friend WithEvents mnuCaption As ContextMenuStrip
+    Friend WithEvents cut As ToolStripMenuItem
+    Friend WithEvents copy As ToolStripMenuItem
+    Friend WithEvents paste As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+End Class
