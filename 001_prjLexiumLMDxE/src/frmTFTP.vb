@@ -59,7 +59,7 @@ Public Class frmTFTP
             ' always valid.
             If Not blnUpgInProg Then
                 Me.Text = "TFTP Server"
-                netRemoteIP = System.Net.IPAddress.Parse("192.168.33.1")
+                netRemoteIP = System.Net.IPAddress.Parse(strDeviceIP)
                 netRemoteTFTPport = 69
                 ' The form is set as the synchronizing object before listening starts, because
                 ' ProcReceive updates controls.
@@ -295,7 +295,7 @@ Public Class frmTFTP
                         'add block data
                         strStringErr = (Chr(0) & Chr(3) & Chr(0) & Chr(1) & strStringErr)
 
-                        ByteBuf = System.Text.Encoding.UTF8.GetBytes(strStringErr)
+                        ByteBuf = System.Text.Encoding.GetEncoding(1252).GetBytes(strStringErr)
 
                         send_socket(ByteBuf, 1)
 
@@ -381,7 +381,7 @@ Public Class frmTFTP
 
                         ' A file that is an exact multiple of 512 bytes ends with an empty data
                         ' block. iBlockPrefix is then -1, and Space(0) reads nothing.
-                        If iBlockPrefix < 512 Then
+                        If iBlockPrefix < 511 Then
                             'populate packet with small amount of bytes.
                             strStringErr = Space((iBlockPrefix + 1))
                             'Read data into stringstream
@@ -420,9 +420,9 @@ Public Class frmTFTP
                         End If
 
                         sspbFlood.ToolTipText = Format(100 * (iNumOfBytes / iByteCount), "0.0") & "% Complete"
-                        ' Code page 0 is the system default ANSI encoding, matching the per-byte
-                        ' read that FileGet did into the string.
-                        ByteBuf = System.Text.Encoding.GetEncoding(0).GetBytes(strStringErr)
+                        ' Code page 1252 maps each character back to the byte that FileGet and Chr
+                        ' read into the string.
+                        ByteBuf = System.Text.Encoding.GetEncoding(1252).GetBytes(strStringErr)
 
                         send_socket(ByteBuf, 1)
 
@@ -529,7 +529,7 @@ Public Class frmTFTP
     Private Sub cmdHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdHelp.Click
         Dim strPDFpath As String
         ' The help document is opened from the install directory with its associated viewer.
-        strPDFpath = strInstDir & "\firewall.pdf"
+        strPDFpath = Path.Combine(strInstDir, "firewall.pdf")
         Try
             Process.Start(strPDFpath)
         Catch ex As Exception

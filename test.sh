@@ -1,0 +1,15 @@
+#!/usr/bin/env bash
+# Builds the whole suite and runs every test assembly (build/tests/*/*.Tests.dll) under Mono and Xvfb.
+# Ends with the line "N passed, N failed".
+set -eu
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+dotnet build LexiumSuite.sln -nologo -v q -clp:ErrorsOnly
+runner=$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
+set +e
+xvfb-run -a mono "$runner" $(ls build/tests/*/*.Tests.dll) -parallel none -noshadow 2>&1 | tee build/tests.log
+rc=${PIPESTATUS[0]}
+set -e
+grep -v 'GRAND TOTAL' build/tests.log | sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' |
+  awk '{t+=$1; f+=$2+$3; s+=$4} END {printf "%d passed, %d failed\n", t-f-s, f}'
+exit $rc
