@@ -37,6 +37,7 @@ Module modEthernet
 
         Public Sub ListenUDP()
             sock = New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
+            sock.ExclusiveAddressUse = True                 'Mono shares the port otherwise
             sock.Bind(New IPEndPoint(IPAddress.Any, netRemoteTFTPport))
             StartReceive()
         End Sub
