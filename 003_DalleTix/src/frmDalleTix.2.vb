@@ -14,7 +14,6 @@ Partial Public Class frmDalleTix
     End Sub
 
     Private Sub frmDalleTix_Disposed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Disposed
-        Me.Dispose()
     End Sub
 
     Private Sub frmDalleTix_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed

@@ -225,7 +225,7 @@ Partial Public Class frmDalleTix
 
 #Region "Private Sub mnuNewEditWin_MouseUp(sender As Object, e As EventArgs)"
     Private Sub mnuNewEditWin_MouseUp(sender As Object, e As System.EventArgs) _
-      Handles mnuNewEditWindow.MouseUp
+      Handles mnuNewEditWindow.MouseUp, mnuNewEditWin.MouseUp, mnuNew.MouseUp, tsbtnNew.Click
 #Region "Dim"
         Dim drNew As DialogResult
 #End Region
@@ -466,7 +466,7 @@ Partial Public Class frmDalleTix
 #End Region
 
 #Region "    Private Sub mnuOpen_MouseUp(sender As Object, e As EventArgs)"
-    Private Sub mnuOpen_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuOpen_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuOpen.Click, tsbtnOpen.Click
 #Region "        Dim"
         Dim DidItWork As System.Windows.Forms.DialogResult
         Dim curFile As System.IO.FileInfo
@@ -595,7 +595,7 @@ Partial Public Class frmDalleTix
 #End Region
 
 #Region "mnuExit_MouseUp"
-    Private Sub mnuExit_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuExit_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExit.Click
 
         Me.Close()
 
@@ -604,7 +604,7 @@ Partial Public Class frmDalleTix
 
 #Region "Private Sub mnuAbout_MouseUp(sender As Object, e As EventArgs)"
 
-    Private Sub mnuAbout_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuAbout_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuAbout.MouseUp
         frmAbout.ShowDialog(Me)
     End Sub
 
@@ -689,7 +689,7 @@ Partial Public Class frmDalleTix
 #End Region
 
 #Region "Private Sub mnuSave_MouseUp(sender As Object, e As EventArgs)"
-    Private Sub mnuSave_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuSave_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSave.Click, tsbtnSave.Click
         SaveFile()
     End Sub
 #End Region

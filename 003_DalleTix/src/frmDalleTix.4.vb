@@ -5,7 +5,7 @@ Partial Public Class frmDalleTix
 
 #Region " Printing Code "
 
-    Private Sub mnuSaveAs_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuSaveAs_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSaveAs.MouseUp
 
         Dim hiWindow As Integer
         Dim strExt As String

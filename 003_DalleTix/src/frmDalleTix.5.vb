@@ -13,11 +13,11 @@ Partial Public Class frmDalleTix
 
             On Error Resume Next
 
-            ' Unless the active window type equals both WinTyp and DrvTyp, both assistant panels
+            ' Unless the active window matches both WinTyp (its type) and DrvTyp (its device), both assistant panels
             ' are hidden, the menu is unchecked and CloseForms runs. Because of On Error Resume
             ' Next above, any failing step in this routine is skipped silently, for example an
             ' index into NE, NT or ANSI_Win with no window behind it.
-            If (AssistantTypes.WinTyp <> ActiveWindow.Type) Or (AssistantTypes.DrvTyp <> ActiveWindow.Type) Then
+            If (AssistantTypes.WinTyp <> ActiveWindow.Type) Or (AssistantTypes.DrvTyp <> If(ActiveWindow.Type = 1, Doc_Win(ActiveWindow.Pointer).Device, ANSI_Win(ActiveWindow.Pointer).Device)) Then
                 .pnlPgmmgAssistant.Visible = False
                 .pnlConfigAssistant.Visible = False
                 .mnuAssistant.Checked = False
@@ -278,7 +278,7 @@ Partial Public Class frmDalleTix
         'File Tab - File History
         '--------------------------
 
-        Dim iFirstAddCt As Integer = 13
+        Dim iFirstAddCt As Integer = 16
         Dim mnuFILX As ToolStripMenuItem
         Dim I As Integer
         Dim Itm As Integer
@@ -301,8 +301,8 @@ Partial Public Class frmDalleTix
                 End If
                 tssFileHistory.Enabled = True
                 tssFileHistory.Visible = True
-                ' Items at index 13 and beyond are history entries. All of them are removed before
-                ' the list is rebuilt, and the first 13 File menu items are kept.
+                ' Items at index 16 and beyond are history entries. All of them are removed before
+                ' the list is rebuilt, and the first 16 File menu items are kept.
                 If filehist.Count >= iFirstAddCt Then
                     Do Until filehist.Count <= iFirstAddCt
                         filehist.RemoveAt(iFirstAddCt)
@@ -310,7 +310,7 @@ Partial Public Class frmDalleTix
                 End If
                 For Itm = I To iFile_History_Ct
                     ' This is incremented before the Add, so iFirstAddCt - 1 is the index of the
-                    ' item just added (13 for the first one).
+                    ' item just added (16 for the first one).
                     iFirstAddCt += 1
                     mnuFILX = New ToolStripMenuItem
                     mnuFILX.Text = strFile_History(Itm)
@@ -326,9 +326,9 @@ Partial Public Class frmDalleTix
                     End If
                 Next
             Else
-                ' With history turned off, only the item at index 13 is disabled and hidden.
-                filehist.Item(iFirstAddCt).Enabled = False
-                filehist.Item(iFirstAddCt).Visible = False
+                ' With history turned off, only the history separator is disabled and hidden.
+                tssFileHistory.Enabled = False
+                tssFileHistory.Visible = False
             End If
 
             filehist = Nothing

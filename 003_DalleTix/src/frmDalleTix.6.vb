@@ -56,7 +56,7 @@ Partial Public Class frmDalleTix
 	''' Numeric item names index strFile_History. While the simulator is checked and the active
 	''' document's program is running, loading is refused so the running program is not replaced.
 	''' </summary>
-	Private Sub mnuFile_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+	Private Sub mnuFile_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles mnuFile.DropDownItemClicked
 		If IsNumeric(e.ClickedItem.Name) Then
 			If mnuSimulator.Checked Then
 				If CTLe(iActiveDoc).bPgmRunning Then

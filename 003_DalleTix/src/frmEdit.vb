@@ -32,6 +32,7 @@ Public Class frmEdit
             ' Question (32) the style is 35.
             eChoice = MDMsgBox("Save Changes to " & Doc_Win(iDocCt).Name & "?", MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Question, "Save Changes", False, "")
             If eChoice = vbYes Then
+                iActiveDoc = iDocCt : ActiveWindow = frmDalleTix.FindWindow(strFindName())
                 frmDalleTix.SaveFile()
                 Doc_Win(iDocCt).Changed = False
             ElseIf eChoice = vbCancel Then

@@ -11,7 +11,6 @@ Public Class frmErrorLists
         iEL_Width = Me.Width
 
         frmDalleTix.mnuErrList.Checked = False
-        Me.Dispose()
 
     End Sub
     Private Sub frmErrorLists_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -7,7 +7,7 @@ Partial Public Class frmFuncKeys
         ' The browse starts from the INI file name. The tree is refilled only when drGet_File
         ' returns Yes.
         strPref_FileName = strINI_FileName
-        If drGet_File(2, 3, strPref_FileName) = Windows.Forms.DialogResult.Yes Then
+        If drGet_File(2, 3, strPref_FileName) = System.Windows.Forms.DialogResult.Yes Then
 
             'set function key data path in the tree menu
             Fill_Function_Key_Tree(strPref_FileName)

@@ -6,7 +6,6 @@ Public Class frmMDMsgBox
     ' ***************************************
     Private Sub frmMDMsgBox_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         Me.DialogResult = MBR
-        Me.Dispose()
     End Sub
 
     ' ***********************************
@@ -96,7 +95,7 @@ Public Class frmMDMsgBox
             Case 0, 1, 2        '   OK, Cancel, Abort, Retry, Ignore
 
             Case 3, 4       ' Yes, No, Cancel
-                MBR = Windows.Forms.DialogResult.Yes
+                MBR = System.Windows.Forms.DialogResult.Yes
 
             Case 5      '   Retry, Cancel
 
@@ -117,7 +116,7 @@ Public Class frmMDMsgBox
             ' Yes or None.
             Case 1, 2       ' Show Ok & Cancel, Abort Retry Ignore
             Case 3, 4       ' Yes, No, Cancel
-                MBR = Windows.Forms.DialogResult.No
+                MBR = System.Windows.Forms.DialogResult.No
             Case 5      '   Retry, Cancel
         End Select
         Me.Dispose()
@@ -128,11 +127,11 @@ Public Class frmMDMsgBox
             Case 0      '   Only OK button
 
             Case 1      '   Ok/Cancel
-                MBR = Windows.Forms.DialogResult.Cancel
+                MBR = System.Windows.Forms.DialogResult.Cancel
             Case 2      '   Abort, Retry, Ignore
 
             Case 3      '   Yes, No, Cancel
-                MBR = Windows.Forms.DialogResult.Cancel
+                MBR = System.Windows.Forms.DialogResult.Cancel
             Case 4      ' Yes, No
             Case 5      '   Retry, Cancel
 

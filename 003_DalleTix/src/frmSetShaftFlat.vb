@@ -22,7 +22,7 @@ Public Class frmSetShaftFlat
     ''' </summary>
     Private iPtrArray(StartUpModule.iComm_Ct) As Integer
     Private bConnected As Boolean = False
-    Private WithEvents SFSock As New modSocket.ClientSocket
+    Private WithEvents SFSock As New modEthernet.ClientSocket
     Private EndPt As System.Net.IPEndPoint
 
     Private Sub frmSetShaftFlat_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -18,7 +18,7 @@ Partial Public Class frmSimulator
 
         If My.Computer.FileSystem.FileExists(strFileName) = True Then
             Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(strFileName)
-                MyReader.TextFieldType = FileIO.FieldType.Delimited
+                MyReader.TextFieldType = Microsoft.VisualBasic.FileIO.FieldType.Delimited
                 MyReader.Delimiters = New String() {","}
                 MyReader.HasFieldsEnclosedInQuotes = False
                 While Not MyReader.EndOfData

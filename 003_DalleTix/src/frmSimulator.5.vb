@@ -462,11 +462,11 @@ Partial Public Class frmSimulator
                                                                         ' two digits of the year, then the day of the month
                                                                         ' padded to four digits.
                                                                         sTemp = "000" : iTemp = DatePart(DateInterval.DayOfYear, Today)
-                                                                        TempStr = Right(sTemp & iTemp.ToString, 3)
+                                                                        TempStr = Strings.Right(sTemp & iTemp.ToString, 3)
                                                                         sTemp = Mid(CStr(DatePart(DateInterval.Year, Today)), 3, 2).ToString
                                                                         TempStr = TempStr & sTemp
                                                                         sTemp = "0000" : iTemp = DatePart(DateInterval.Day, Today)
-                                                                        TempStr = TempStr & Right(sTemp & iTemp.ToString, 4)
+                                                                        TempStr = TempStr & Strings.Right(sTemp & iTemp.ToString, 4)
                                                                         sPrtData = TempStr
                                                                     Case "tb"
                                                                         sPrtData = TBL(iPtr).ToString
@@ -565,7 +565,7 @@ Partial Public Class frmSimulator
                                                     GetValResult.NewPtr = iPtr '********  Update GetValResult.NewPtr ************************************
                                                     If wFindLabel(TempVar.ToUpper, True, DummyUV, Doc_Win(iSimActDoc).Device, iSimActDoc).Table = 0 Then   '*** Unknown User Variable
                                                         iPtr = GetValResult.NewPtr : GetValResult = rsltGetValue(strProgramLine, iPtr)
-                                                        AddUsrVar(fdFoundField.Field, GetValResult.Value)
+                                                        AddUsrVar(fdFoundField.Field, GetValResult.Value, "")
                                                         Exit Do
                                                     End If
                                             End Select

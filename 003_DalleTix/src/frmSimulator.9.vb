@@ -608,7 +608,7 @@ Partial Public Class frmSimulator
     End Sub
 
     Private Sub addwatch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles addwatch.Click
-        If frmAddWatch.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+        If frmAddWatch.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
             ' An empty name is ignored even when the dialog returns OK.
             If strNewWatch.Length > 0 Then      'update the string array
                 AddToWatchArray(strNewWatch)
@@ -653,7 +653,7 @@ Partial Public Class frmSimulator
             ' The dialog sets EditWin to 1 to report a change; on OK with 0 nothing is applied.
             wWatchEdit.EditWin = 0        'used as a return value
             l = frmWatchEdit.ShowDialog(Me)
-            If l = Windows.Forms.DialogResult.OK Then
+            If l = System.Windows.Forms.DialogResult.OK Then
                 If wWatchEdit.EditWin = 1 Then
                     .Item(0).Text = wWatchEdit.Name
                     .Item(0).SubItems(1).Text = wWatchEdit.Value

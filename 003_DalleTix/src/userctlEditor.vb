@@ -1,0 +1,133 @@
+''' <summary>
+''' The program editor inside each frmEdit window (CTLe(i)): the text box, its view settings, the
+''' program's variables and labels, and the simulator's per-program state.
+''' </summary>
+Public Class userctlEditor
+    Inherits UserControl
+
+    Friend WithEvents rtbEditor As New RichTextBoxEx
+    Friend DOCView As EDITOR_WINDOW
+    Friend iIndentLevel As Integer
+
+    'Program variables and labels
+    Friend GlobalUV(0), LocalUV(0), ProgUV(0) As USER_VAR
+    Friend iGlobalUV_Ct, iLocalUV_Ct, iProgUV_Ct As Integer
+
+    'Simulator state (finished with the simulator)
+    Friend bPgmRunning, bPgmStepping, bPgmHeld, bPgmPaused, bPgmStopped As Boolean
+    Friend iPgmCurLine, iHighlightedLine, iStackPtr, iErCt As Integer
+    Friend iStackMax As Integer = 32
+    Friend iStack(32) As Integer
+    Friend Hold(32) As String
+    Friend BP(0) As BRKPT
+    Friend ErLog(0) As ERROR_LOG
+    Friend DVFs(0) As MCode_VAR
+    Friend TYPs(32) As String
+    Friend WithEvents toggleBP As New ToolStripMenuItem("Toggle Breakpoint")
+    Friend WithEvents clearBPs As New ToolStripMenuItem("Clear Breakpoints")
+    Friend WithEvents addwatch As New ToolStripMenuItem("Add Watch")
+
+    Public Sub New()
+        Set_View(DOCView, EditorView)
+        rtbEditor.Dock = DockStyle.Fill
+        rtbEditor.DetectUrls = False
+        rtbEditor.WordWrap = False
+        rtbEditor.AcceptsTab = True
+        rtbEditor.Font = New Font(DOCView.Font.Font, DOCView.Font.Size, FontStyle.Regular)
+        rtbEditor.ForeColor = DOCView.FColor
+        rtbEditor.BackColor = DOCView.BColor
+        rtbEditor.ContextMenuStrip = frmDalleTix.mnuGeneral
+        Controls.Add(rtbEditor)
+    End Sub
+
+    'Document index of the window this editor sits in
+    Private Function iDoc() As Integer
+        If TypeOf Parent Is frmEdit Then Return CType(Parent, frmEdit).iDocCt
+        Return 0
+    End Function
+
+    'Tracks unsaved changes in Doc_Win().Changed and the " *" mark of the window title
+    Private Sub rtbEditor_ModifiedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rtbEditor.ModifiedChanged
+        Dim i As Integer = iDoc()
+        If i = 0 OrElse i > iDoc_Ct Then Exit Sub
+        Doc_Win(i).Changed = rtbEditor.Modified
+        Dim strT As String = Parent.Text
+        If strT.EndsWith(" *") = rtbEditor.Modified Then Exit Sub
+        If strT.EndsWith(" *") Then strT = strT.Substring(0, strT.Length - 2)
+        Parent.Text = strT & If(rtbEditor.Modified, " *", "")
+        Parent.Width += 1 : Parent.Width -= 1     'Mono repaints an MDI child's caption only on a resize
+    End Sub
+
+    'Any text change marks the program changed (Mono leaves Modified unset on typing); loading and
+    'saving reset Modified afterwards
+    Private Sub rtbEditor_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rtbEditor.TextChanged
+        rtbEditor.Modified = True
+        rtbEditor_ModifiedChanged(sender, e)
+    End Sub
+
+    'Applies the device of the document (the simulator fills its variable table from it)
+    Friend Sub SetDeviceSettings(ByVal bReset As Boolean)
+    End Sub
+
+    'Editor preferences dialog (font, indent, tabs, colours)
+    Friend Sub Get_Set_Editor_Settings()
+    End Sub
+
+    Friend Sub PasteClipboard()
+        If Clipboard.ContainsText Then rtbEditor.SelectedText = Clipboard.GetText
+    End Sub
+
+    'Opens frmFind to find ("find") or replace ("replace") in this program
+    Friend Sub Find_Replace(ByVal strMode As String)
+        bReplace = (strMode = "replace")
+        If rtbEditor.SelectionLength > 0 Then strNewFind = rtbEditor.SelectedText
+        frmFind.ShowDialog(frmDalleTix)
+    End Sub
+
+    Friend Sub Find_Next()
+        If strNewFind.Length = 0 Then
+            Find_Replace("find")
+        ElseIf rtbEditor.Find(strNewFind, rtbEditor.SelectionStart + rtbEditor.SelectionLength, RichTextBoxFinds.WholeWord) >= 0 Then
+            rtbEditor.ScrollToCaret()
+        End If
+    End Sub
+
+    'Reads (bRead) or sets the value of a drive variable in the program's variable table
+    Friend Function strReadSet_Var(ByVal bRead As Boolean, ByVal strVar As String, Optional ByVal strVal As String = "", _
+                                   Optional ByVal bFlag As Boolean = True, Optional ByVal strVal2 As String = "", _
+                                   Optional ByVal strVal3 As String = "") As String
+        For i As Integer = 0 To UBound(DVFs)
+            If String.Compare(DVFs(i).CODE, strVar, True) = 0 Then
+                If Not bRead Then
+                    DVFs(i).VAL = strVal
+                    If strVal2.Length > 0 Then DVFs(i).VAL2 = strVal2
+                    If strVal3.Length > 0 Then DVFs(i).VAL3 = strVal3
+                End If
+                Return DVFs(i).VAL
+            End If
+        Next
+        Return "Error: " & strVar
+    End Function
+
+    Friend Function mcRead_MCodeVar(ByVal strVar As String) As MCode_VAR
+        For i As Integer = 0 To UBound(DVFs)
+            If String.Compare(DVFs(i).CODE, strVar, True) = 0 Then Return DVFs(i)
+        Next
+        Return New MCode_VAR
+    End Function
+
+    'Simulator members, finished with the simulator
+    Friend Function ecReadSet_Error(ByVal strName As String, Optional ByVal strCode As String = "", Optional ByVal strNum As String = "") As ErrCode
+        Return New ErrCode With {.Code = "0", .Name = strName, .Description = ""}
+    End Function
+    Friend Sub Highlight_Line(ByVal iLine As Integer, ByVal bOn As Boolean)
+    End Sub
+    Friend Sub Clear_BrkPts()
+    End Sub
+    Friend Sub Display_BP(ByVal iLine As Integer)
+    End Sub
+    Friend Sub DisplayCurLineCol()
+    End Sub
+    Friend Sub ToggleBrkPt()
+    End Sub
+End Class
