@@ -547,8 +547,12 @@ Public Module StartUpModule
                              ByVal bCkBox As Boolean, ByVal strCkb As String) As MsgBoxResult
         strMessage = strMsg : iMsgBoxStyle = Style : strTitle = strTtl
         bCheckBox = bCkBox : strCkbMsg = strCkb
+        Dim Owner As Form = Nothing
+        For Each F As Form In Application.OpenForms
+            If TypeOf F Is frmDalleTix Then Owner = F
+        Next
         Using MB As New frmMDMsgBox
-            Return CType(MB.ShowDialog(), MsgBoxResult)
+            Return CType(MB.ShowDialog(Owner), MsgBoxResult)
         End Using
     End Function
 
@@ -723,16 +727,19 @@ Public Module StartUpModule
         With Ed.rtbEditor
             .SelectionLength = 0
             If .SelectionStart > 0 AndAlso .Text(.SelectionStart - 1) <> vbLf Then .SelectedText = vbLf
-            For Each M As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(strCode, "\w+|\W+")
+            Dim iStart As Integer = .SelectionStart
+            .SelectedText = strLine & vbLf
+            'Colour the inserted line: reserved words, then the comment, by selecting each range
+            For Each M As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(strCode, "\w+")
+                .Select(iStart + M.Index, M.Length)
                 .SelectionColor = If(bReservedWord(M.Value), Ed.DOCView.RColor, Ed.DOCView.FColor)
-                .SelectedText = M.Value
             Next
             If iQuote >= 0 Then
+                .Select(iStart + iQuote, strLine.Length - iQuote)
                 .SelectionColor = Ed.DOCView.CColor
-                .SelectedText = strLine.Substring(iQuote)
             End If
+            .Select(iStart + strLine.Length + 1, 0)
             .SelectionColor = Ed.DOCView.FColor
-            .SelectedText = vbLf
         End With
     End Sub
 #End Region

@@ -49,6 +49,7 @@ Partial Public Class frmDalleTix
                                                    MsgBoxStyle.YesNoCancel + MsgBoxStyle.Exclamation, "Programs Modified", False, "")
                 If rtn = MsgBoxResult.Cancel Then
                     e.Cancel = True
+                    bDisposing = False
                     Exit Sub
                 ElseIf rtn = MsgBoxResult.Yes Then
                     ' iActiveDoc is moved to each document before its save prompt and is left on

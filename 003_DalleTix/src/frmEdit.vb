@@ -5,9 +5,10 @@ Public Class frmEdit
     Private Sub frmEdit_FormClosed(sender As Object, _
              e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Debug.Print("Closed : Pgm" & iDocCt.ToString)
-        ' Bounds are stored only when the close was not a user close; a user close marks the slot
+        ' Bounds are stored only when the close was not a user close (Mono reports UserClosing for
+        ' the children of a closing main form too, hence bDisposing); a user close marks the slot
         ' with State -1.
-        If e.CloseReason <> CloseReason.UserClosing Then
+        If e.CloseReason <> CloseReason.UserClosing Or bDisposing Then
             ' Maximized or minimized bounds are not stored, so the normal-size bounds survive.
             If WindowState = FormWindowState.Normal Then
                 Doc_Win(iDocCt).Width = Me.Width

@@ -55,7 +55,9 @@ Public Class userctlEditor
         If strT.EndsWith(" *") = rtbEditor.Modified Then Exit Sub
         If strT.EndsWith(" *") Then strT = strT.Substring(0, strT.Length - 2)
         Parent.Text = strT & If(rtbEditor.Modified, " *", "")
-        Parent.Width += 1 : Parent.Width -= 1     'Mono repaints an MDI child's caption only on a resize
+        With CType(Parent, Form)
+            .ShowIcon = Not .ShowIcon : .ShowIcon = Not .ShowIcon     'repaints the caption on Mono
+        End With
     End Sub
 
     'Any text change marks the program changed (Mono leaves Modified unset on typing); loading and
