@@ -1,0 +1,4 @@
+'Shell, finished in its own issue
+Public Class frmReMapDrive
+    Inherits Form
+End Class
