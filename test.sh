@@ -5,6 +5,7 @@ set -eu
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build LexiumSuite.sln -nologo -v q -clp:ErrorsOnly
+gcc -shared -fPIC -o build/ptyshim.so stubs/ptyshim.c -ldl && export LD_PRELOAD=$PWD/build/ptyshim.so  # Mono SerialPort on a stand-in drive's pty (stubs/)
 runner=$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 set +e
 xvfb-run -a mono "$runner" $(ls build/tests/*/*.Tests.dll) -parallel none -noshadow 2>&1 | tee build/tests.log

@@ -310,7 +310,7 @@ namespace prjLexiumLMDxP {
                 txtHTb.ForeColor = Color.Black;
             }
             nupdnHT.Value = Conversions.ToDecimal(NewLateBinding.LateGet(sender, null, "value", new object[] { }, null, null, null));
-            nupdnHT.Value = Conversions.ToDecimal(NewLateBinding.LateGet(sender, null, "value", new object[] { }, null, null, null));
+            nupdnHTb.Value = Conversions.ToDecimal(NewLateBinding.LateGet(sender, null, "value", new object[] { }, null, null, null));
         }
 
         private void nupdnCM_ValueChanged(System.Object sender, System.EventArgs e)

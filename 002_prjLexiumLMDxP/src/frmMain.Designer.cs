@@ -519,7 +519,7 @@ namespace prjLexiumLMDxP
 				nupdnLD.Value = nupdnLD.Maximum;
 				nupdnLD.Value = modAccuStep.intLD;
 				txtLD.ForeColor = Color.Black;
-				modAccuStep.intLG = modAccuStep.intLDprev;
+				modAccuStep.intLG = modAccuStep.intLGprev;
 				nupdnLG.Value = nupdnLG.Maximum;
 				nupdnLG.Value = modAccuStep.intLG;
 				txtLG.ForeColor = Color.Black;
