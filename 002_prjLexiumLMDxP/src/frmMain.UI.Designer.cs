@@ -69,7 +69,7 @@ namespace prjLexiumLMDxP
 			txt = Txt(p, "txt" + mn, new Point(at.X + 185, at.Y), 95);
 		}
 
-		static TextBox Shown(Control p, int r, string name, string caption)
+		static TextBox Display(Control p, int r, string name, string caption)
 		{
 			Lbl(p, Cell(r), caption);
 			return Txt(p, name, Cell(r) + new Size(100, 0), 120);
@@ -163,9 +163,9 @@ namespace prjLexiumLMDxP
 			Row(tpSetup, 4, "BD", "Baud rate", out nupdnBD, out txtBD, 5, 1);
 			Lbl(tpSetup, Cell(5), "Device name");
 			txtDN = Txt(tpSetup, "txtDN", Cell(5) + new Size(100, 0), 80, false);
-			txtFWVer = Shown(tpSetup, 7, "txtFWVer", "Firmware");
-			txtHWVer = Shown(tpSetup, 8, "txtHWVer", "Hardware");
-			txtBTver = Shown(tpSetup, 9, "txtBTver", "Boot");
+			txtFWVer = Display(tpSetup, 7, "txtFWVer", "Firmware");
+			txtHWVer = Display(tpSetup, 8, "txtHWVer", "Hardware");
+			txtBTver = Display(tpSetup, 9, "txtBTver", "Boot");
 			fraPY = Frame(tpSetup, "fraPY", "Party mode", 300, 85, 130, 65);
 			radPYdis = Rad(fraPY, "radPYdis", "Disabled", 0);
 			radPYenb = Rad(fraPY, "radPYenb", "Enabled", 1);
@@ -198,8 +198,8 @@ namespace prjLexiumLMDxP
 			Row(tpBasic, 5, "FMb", "Clock filter", out nupdnFMb, out txtFMb, modAccuStep.strFMarray.Length - 1);
 			Row(tpBasic, 6, "EAb", "Encoder accel", out nupdnEAb, out txtEAb, 32767);
 			Row(tpBasic, 7, "FEb", "Fault error", out nupdnFEb, out txtFEb, 32767);
-			txtFWVerB = Shown(tpBasic, 9, "txtFWVerB", "Firmware");
-			txtHWVerB = Shown(tpBasic, 10, "txtHWVerB", "Hardware");
+			txtFWVerB = Display(tpBasic, 9, "txtFWVerB", "Firmware");
+			txtHWVerB = Display(tpBasic, 10, "txtHWVerB", "Hardware");
 			fraCIb = Frame(tpBasic, "fraCIb", "Clock inputs", 300, 8, 150, 65);
 			chkCI1b = Chk(fraCIb, "chkCI1b", "Input 1", 10, 18);
 			chkCI2b = Chk(fraCIb, "chkCI2b", "Input 2", 10, 38);
@@ -272,7 +272,7 @@ namespace prjLexiumLMDxP
 			Row(tpProfile, 10, "LT", "LT", out nupdnLT, out txtLT, 65535);
 			Row(tpProfile, 11, "MU", "Motor units", out nupdnMU, out txtMU, 1000000);
 			chkMU = Chk(tpProfile, "chkMU", "Use MU", 300, 10 + 27 * 11);
-			txtSL = Shown(tpProfile, 12, "txtSL", "Slew (SL)");
+			txtSL = Display(tpProfile, 12, "txtSL", "Slew (SL)");
 			Row(tpInputs, 0, "ID", "ID", out nupdnID, out txtID, 32767);
 			Row(tpInputs, 1, "DD", "DD", out nupdnDD, out txtDD, 32767);
 			Row(tpInputs, 2, "SD", "SD", out nupdnSD, out txtSD, 32767);
@@ -289,18 +289,18 @@ namespace prjLexiumLMDxP
 			radAM3 = Rad(fraAM, "radAM3", "3", 3);
 
 			// Status (read only)
-			txtV = Shown(tpStatus, 0, "txtV", "Velocity (V)");
-			txtMV = Shown(tpStatus, 1, "txtMV", "Moving (MV)");
-			txtVC = Shown(tpStatus, 2, "txtVC", "VC");
-			txtLL = Shown(tpStatus, 3, "txtLL", "LL");
-			txtLR = Shown(tpStatus, 4, "txtLR", "LR");
-			txtST = Shown(tpStatus, 5, "txtST", "Stall (ST)");
-			txtT = Shown(tpStatus, 6, "txtT", "Temperature (T)");
-			txtAI = Shown(tpStatus, 7, "txtAI", "AI");
-			txtAV = Shown(tpStatus, 8, "txtAV", "AV");
-			txtBV = Shown(tpStatus, 9, "txtBV", "BV");
-			txtVT = Shown(tpStatus, 10, "txtVT", "VT");
-			txtER = Shown(tpStatus, 11, "txtER", "Error (ER)");
+			txtV = Display(tpStatus, 0, "txtV", "Velocity (V)");
+			txtMV = Display(tpStatus, 1, "txtMV", "Moving (MV)");
+			txtVC = Display(tpStatus, 2, "txtVC", "VC");
+			txtLL = Display(tpStatus, 3, "txtLL", "LL");
+			txtLR = Display(tpStatus, 4, "txtLR", "LR");
+			txtST = Display(tpStatus, 5, "txtST", "Stall (ST)");
+			txtT = Display(tpStatus, 6, "txtT", "Temperature (T)");
+			txtAI = Display(tpStatus, 7, "txtAI", "AI");
+			txtAV = Display(tpStatus, 8, "txtAV", "AV");
+			txtBV = Display(tpStatus, 9, "txtBV", "BV");
+			txtVT = Display(tpStatus, 10, "txtVT", "VT");
+			txtER = Display(tpStatus, 11, "txtER", "Error (ER)");
 
 			cmdRecall = Cmd(this, "cmdRecall", "&Recall", 0);
 			cmdSet = Cmd(this, "cmdSet", "&Set", 1);

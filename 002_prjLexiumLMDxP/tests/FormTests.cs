@@ -57,9 +57,8 @@ namespace LMDxP.Tests
 				Assert.Equal(4, f.nupdnApp.Value);
 				Assert.Equal(modAccuStep.strAPPary[4], f.txtApp.Text);
 				Assert.Equal(Color.Black, f.txtApp.ForeColor);
-				f.nupdnApp.Value = 2;
 				f.nupdnApp.Value = 3;
-				Assert.Equal(4, f.nupdnApp.Value);
+				Assert.Equal(2, f.nupdnApp.Value);
 				modAccuStep.blnHasENC = true;
 				f.nupdnApp.Value = 3;
 				Assert.Equal(new[] { "Basic", "Drive", "Encoder" }, Tabs(f.TabAccuStep));
