@@ -11,6 +11,6 @@ set +e
 xvfb-run -a mono "$runner" $(ls build/tests/*/*.Tests.dll) -parallel none -noshadow 2>&1 | tee build/tests.log
 rc=${PIPESTATUS[0]}
 set -e
-grep -v 'GRAND TOTAL' build/tests.log | sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' |
+grep -v 'GRAND TOTAL' build/tests.log | sed -n 's/.*Total: *\([0-9]*\), Errors: *\([0-9]*\), Failed: *\([0-9]*\), Skipped: *\([0-9]*\).*/\1 \2 \3 \4/p' |
   awk '{t+=$1; f+=$2+$3; s+=$4} END {printf "%d passed, %d failed\n", t-f-s, f}'
 exit $rc
