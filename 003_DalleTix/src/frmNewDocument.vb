@@ -25,7 +25,9 @@ Public Class frmNewDocument
         AcceptButton = btnOK : CancelButton = btnCancel
     End Sub
 
-    Private Sub frmNewDocument_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+    'The dialog is reused (default instance), so each showing proposes a fresh name
+    Private Sub frmNewDocument_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.VisibleChanged
+        If Not Visible Then Exit Sub
         txtName.Text = "Program" & (iDoc_Ct + 1)
         txtName.SelectAll()
         ActiveControl = txtName
