@@ -5,6 +5,7 @@ set -eu
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build LexiumSuite.sln -nologo -v q -clp:ErrorsOnly
+stubs/pdfprinter.sh   # stand-in printer (CUPS + cups-pdf) for the print test
 gcc -shared -fPIC -o build/ptyshim.so stubs/ptyshim.c -ldl && export LD_PRELOAD=$PWD/build/ptyshim.so  # Mono SerialPort on a stand-in drive's pty (stubs/)
 runner=$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 set +e

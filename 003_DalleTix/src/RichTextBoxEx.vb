@@ -19,8 +19,11 @@ Namespace Global.RTBExVB
         'Draws the lines from iCharFrom that fit on the page (unless bMeasureOnly) and returns the
         'index of the first character that did not fit
         Public Function FormatRange(ByVal bMeasureOnly As Boolean, ByVal e As PrintPageEventArgs, ByVal iCharFrom As Integer, ByVal iCharTo As Integer) As Integer
-            Dim rcPage As Rectangle = e.MarginBounds
-            Dim fLineHt As Single = Me.Font.GetHeight(e.Graphics)
+            'The page is laid out in hundredths of an inch; Mono's printer graphics draw in points
+            '(1/72 inch) whatever their PageUnit says, so there it is scaled to points
+            Dim fUnit As Single = If(Type.GetType("Mono.Runtime") Is Nothing, 1.0F, 0.72F)
+            Dim rcPage As RectangleF = New RectangleF(e.MarginBounds.X * fUnit, e.MarginBounds.Y * fUnit, e.MarginBounds.Width * fUnit, e.MarginBounds.Height * fUnit)
+            Dim fLineHt As Single = Me.Font.GetHeight(e.Graphics) * fUnit
             Dim fY As Single = rcPage.Top
             Dim iPos As Integer = iCharFrom
             Do While iPos < iCharTo AndAlso fY + fLineHt <= rcPage.Bottom

@@ -118,7 +118,7 @@ Partial Public Class frmDalleTix
     End Sub
 
 
-    Private Sub mnuPrint_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuPrint_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPrint.Click, tsbtnPrint.Click
 
         Dim result As DialogResult
 
