@@ -48,7 +48,7 @@ Partial Class frmMDMsgBox
         '
         Me.btnOK.Location = New System.Drawing.Point(96, 69)
         Me.btnOK.Name = "btnOK"
-        Me.btnOK.Size = New System.Drawing.Size(69, 21)
+        Me.btnOK.Size = New System.Drawing.Size(69, 23)
         Me.btnOK.TabIndex = 1
         Me.btnOK.Text = "OK"
         Me.btnOK.UseVisualStyleBackColor = True
@@ -58,7 +58,7 @@ Partial Class frmMDMsgBox
         Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btnCancel.Location = New System.Drawing.Point(176, 69)
         Me.btnCancel.Name = "btnCancel"
-        Me.btnCancel.Size = New System.Drawing.Size(69, 21)
+        Me.btnCancel.Size = New System.Drawing.Size(69, 23)
         Me.btnCancel.TabIndex = 0
         Me.btnCancel.Text = "Cancel"
         Me.btnCancel.UseVisualStyleBackColor = True
@@ -86,7 +86,7 @@ Partial Class frmMDMsgBox
         '
         Me.btnYes.Location = New System.Drawing.Point(16, 69)
         Me.btnYes.Name = "btnYes"
-        Me.btnYes.Size = New System.Drawing.Size(69, 21)
+        Me.btnYes.Size = New System.Drawing.Size(69, 23)
         Me.btnYes.TabIndex = 2
         Me.btnYes.Text = "Yes"
         Me.btnYes.UseVisualStyleBackColor = True
