@@ -312,7 +312,7 @@ Public Module StartUpModule
     Public strMessage As String = "", strTitle As String = "", strCkbMsg As String = ""
     Public iMsgBoxStyle As Integer
     Public bCheckBox As Boolean
-    Public strFind() As String = {""}, strReplace() As String = {""}
+    Public strFind(), strReplace() As String
     Public iFindCt, iReplaceCt As Integer
     Public strNewFind As String = "", strNewReplace As String = ""
     Public bReplace As Boolean
