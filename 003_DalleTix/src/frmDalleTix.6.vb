@@ -25,11 +25,11 @@ Partial Public Class frmDalleTix
 			If Windows(i).Type = 1 Then
 				iActiveDoc = Windows(i).Pointer
 				If NE(iActiveDoc).WindowState = FormWindowState.Minimized Then NE(iActiveDoc).WindowState = FormWindowState.Normal
-				NE(iActiveDoc).Focus()
+				NE(iActiveDoc).Activate()
 			Else
 				iActiveCom = Windows(i).Pointer
 				If NT(iActiveCom).WindowState = FormWindowState.Minimized Then NT(iActiveCom).WindowState = FormWindowState.Normal
-				NT(iActiveCom).Focus()
+				NT(iActiveCom).Activate()
 			End If
 		End If
 
@@ -424,7 +424,7 @@ Partial Public Class frmDalleTix
 	''' <summary>
 	''' Type 1 opens the editor settings and Type 2 the terminal settings; other types do nothing.
 	''' </summary>
-	Private Sub tsbtnProperties_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub tsbtnProperties_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbtnProperties.Click
 		If ActiveWindow.Type = 1 Then
 			CTLe(ActiveWindow.Pointer).Get_Set_Editor_Settings()
 		ElseIf ActiveWindow.Type = 2 Then

@@ -93,6 +93,7 @@ Public Class frmEdit
 
         CTLe(iDocCt) = New userctlEditor
         Me.Controls.Add(CTLe(iDocCt))
+        AddHandler CTLe(iDocCt).rtbEditor.GotFocus, AddressOf frmEdit_GotFocus     'Mono raises no Activated when a click switches windows
         CTLe(iDocCt).Size = Me.ClientSize
         Me.Show()
         ' bLoading stays True until here so the Resize events raised by setting the state,
