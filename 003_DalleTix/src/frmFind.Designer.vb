@@ -76,7 +76,7 @@ Partial Class frmFind
         '
         Me.btnFind.Location = New System.Drawing.Point(270, 13)
         Me.btnFind.Name = "btnFind"
-        Me.btnFind.Size = New System.Drawing.Size(72, 21)
+        Me.btnFind.Size = New System.Drawing.Size(72, 23)
         Me.btnFind.TabIndex = 5
         Me.btnFind.Text = "Find Next"
         Me.btnFind.UseVisualStyleBackColor = True
@@ -85,7 +85,7 @@ Partial Class frmFind
         '
         Me.btnCancel.Location = New System.Drawing.Point(270, 39)
         Me.btnCancel.Name = "btnCancel"
-        Me.btnCancel.Size = New System.Drawing.Size(72, 21)
+        Me.btnCancel.Size = New System.Drawing.Size(72, 23)
         Me.btnCancel.TabIndex = 6
         Me.btnCancel.Text = "Cancel"
         Me.btnCancel.UseVisualStyleBackColor = True
@@ -94,7 +94,7 @@ Partial Class frmFind
         '
         Me.btnReplace.Location = New System.Drawing.Point(270, 75)
         Me.btnReplace.Name = "btnReplace"
-        Me.btnReplace.Size = New System.Drawing.Size(72, 21)
+        Me.btnReplace.Size = New System.Drawing.Size(72, 23)
         Me.btnReplace.TabIndex = 7
         Me.btnReplace.Text = "Replace..."
         Me.btnReplace.UseVisualStyleBackColor = True
@@ -103,7 +103,7 @@ Partial Class frmFind
         '
         Me.btnReplaceAll.Location = New System.Drawing.Point(270, 101)
         Me.btnReplaceAll.Name = "btnReplaceAll"
-        Me.btnReplaceAll.Size = New System.Drawing.Size(72, 21)
+        Me.btnReplaceAll.Size = New System.Drawing.Size(72, 23)
         Me.btnReplaceAll.TabIndex = 8
         Me.btnReplaceAll.Text = "Replace All"
         Me.btnReplaceAll.UseVisualStyleBackColor = True
