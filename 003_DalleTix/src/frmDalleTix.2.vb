@@ -136,16 +136,16 @@ Partial Public Class frmDalleTix
                 Directory.SetCurrentDirectory(strApp_Dir)
                 Directory.SetCurrentDirectory("..")
                 Me.mnuUtilities.Visible = True
-                If System.IO.File.Exists(Directory.GetCurrentDirectory & "\LMDxP\LexiumMDriveLMDxP.exe") Then
-                    procLMDxP.FileName = Directory.GetCurrentDirectory & "\LMDxP\LexiumMDriveLMDxP.exe"
+                If System.IO.File.Exists(Path.Combine(Directory.GetCurrentDirectory, "LMDxP", "LexiumMDriveLMDxP.exe")) Then
+                    procLMDxP.FileName = Path.Combine(Directory.GetCurrentDirectory, "LMDxP", "LexiumMDriveLMDxP.exe")
                     Me.mnuPulseAndDir.Enabled = True
                 End If
-                If System.IO.File.Exists(Directory.GetCurrentDirectory & "\LMDxE\Lexium_MDrive_LMDxE.exe") Then
-                    procLMDxE.FileName = Directory.GetCurrentDirectory & "\LMDxE\Lexium_MDrive_LMDxE.exe"
+                If System.IO.File.Exists(Path.Combine(Directory.GetCurrentDirectory, "LMDxE", "Lexium_MDrive_LMDxE.exe")) Then
+                    procLMDxE.FileName = Path.Combine(Directory.GetCurrentDirectory, "LMDxE", "Lexium_MDrive_LMDxE.exe")
                     Me.mnuEthernet.Enabled = True
                 End If
-                If System.IO.File.Exists(Directory.GetCurrentDirectory & "\LMDxA\Lexium Mdrive CANopen.exe") Then
-                    procLMDxA.FileName = Directory.GetCurrentDirectory & "\LMDxA\Lexium Mdrive CANopen.exe"
+                If System.IO.File.Exists(Path.Combine(Directory.GetCurrentDirectory, "LMDxA", "Lexium Mdrive CANopen.exe")) Then
+                    procLMDxA.FileName = Path.Combine(Directory.GetCurrentDirectory, "LMDxA", "Lexium Mdrive CANopen.exe")
                     Me.mnuCANopen.Enabled = True
                 End If
                 Directory.SetCurrentDirectory(strApp_Dir)
@@ -348,7 +348,9 @@ Partial Public Class frmDalleTix
                         .DOCView.AIndnt = False
                         .DOCView.TabEn = False
                         .rtbEditor.Font = New Font(.DOCView.Font.Font, .DOCView.Font.Size, FontStyle.Regular)
+                        .rtbEditor.BackColor = .DOCView.BColor : .rtbEditor.ForeColor = .DOCView.FColor
                         CurText = .rtbEditor.Lines
+                        If .rtbEditor.Text.EndsWith(vbLf) Then ReDim Preserve CurText(CurText.Length - 2) 'MakeLoad_Cmd ends each line itself
                         ' The editor is cleared and each old line is fed back through MakeLoad_Cmd
                         ' to reformat it under the new view.
                         .rtbEditor.Text = ""

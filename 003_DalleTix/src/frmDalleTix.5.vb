@@ -364,6 +364,7 @@ L0:
                             fl = My.Computer.FileSystem.GetFileInfo(Doc_Win(Windows(I).Pointer).Name)
                             NE(Windows(I).Pointer).Text = fl.Name
                         End If
+                        With NE(Windows(I).Pointer) : .ShowIcon = Not .ShowIcon : .ShowIcon = Not .ShowIcon : End With 'repaints the caption on Mono
                     End If
                 Next
                 ' Toolbar, green bar and status bar visibility are re-applied from the changed
@@ -397,7 +398,7 @@ L0:
 
     End Sub
 
-    Private Sub saveprefs_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub saveprefs_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles saveprefs.MouseUp
 
         'Tools Tab - Save Preferences
         '---------------------------
@@ -408,7 +409,7 @@ L0:
 
     End Sub
 
-    Private Sub saveprefsas_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub saveprefsas_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles saveprefsas.MouseUp
 
         'Tools Tab - Save As
         '----------------------
@@ -427,7 +428,7 @@ L0:
         End With
     End Sub
 
-    Private Sub mnuLoadPrefs_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuLoadPrefs_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuLoadPrefs.MouseUp
 
         'Tools Tab - Save before Exit
         '---------------------------
@@ -648,7 +649,7 @@ L0:
     'Edit Tab - Cut, Copy, and Paste Spots
     '-------------------------------
 
-    Private Sub cut_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles cut.MouseUp
+    Private Sub cut_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles cut.Click, tsbtnCut.Click, mnuGen_Cut.Click
 
         With CTLe(iActiveDoc).rtbEditor
 
@@ -659,7 +660,7 @@ L0:
         End With
     End Sub
 
-    Private Sub copy_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub copy_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles copy.Click, tsbtnCopy.Click, mnuGen_Copy.Click
 
         If ActiveWindow.Type = EDITOR Then
             With CTLe(iActiveDoc).rtbEditor
@@ -691,7 +692,7 @@ L0:
         Next
     End Function
 
-    Private Sub paste_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub paste_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles paste.Click, tsbtnPaste.Click, mnuGen_Paste.Click
 
         With Me
             If ActiveWindow.Type = EDITOR Then
@@ -710,6 +711,21 @@ L0:
             End If
         End With
 
+    End Sub
+
+    'Del (or the menus' Delete) removes the selection, or the character after the caret
+    Private Sub delete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles delete.Click, mnuGen_Delete.Click
+        If ActiveWindow.Type = EDITOR Then
+            With CTLe(iActiveDoc).rtbEditor
+                If .SelectionLength = 0 And .SelectionStart < .TextLength Then .SelectionLength = 1
+                If .SelectionLength > 0 Then .SelectedText = ""
+            End With
+        End If
+    End Sub
+
+    'Select rather than SelectAll, which on Mono selects nothing every other time
+    Private Sub selall_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles selall.Click
+        If ActiveWindow.Type = EDITOR Then CTLe(iActiveDoc).rtbEditor.Select(0, CTLe(iActiveDoc).rtbEditor.TextLength)
     End Sub
 
     Private Sub mnuUpgrade_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -796,7 +812,7 @@ L0:
         frmFindCommSetting.ShowDialog(Me)
     End Sub
 
-    Private Sub mnuErrList_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuErrList.Click
+    Private Sub mnuErrList_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuErrList.Click, tsbtnErrorList.Click
 
 
         If mnuErrList.Checked = False Then

@@ -73,6 +73,14 @@ Public Class userctlEditor
 
     'Editor preferences dialog (font, indent, tabs, colours)
     Friend Sub Get_Set_Editor_Settings()
+        Using dlg As New frmEditorSettings(DOCView)
+            If dlg.ShowDialog(frmDalleTix) <> DialogResult.OK Then Exit Sub
+            EditorView = dlg.View       'the view of new windows, kept in the settings file
+            Dim iType As Integer = ActiveWindow.Type
+            ActiveWindow.Type = WinType.Document    'MakeLoad_Cmd re-enters the lines into the editors, even from a terminal
+            frmDalleTix.ApplyNewDocSettings(dlg.View, eFIRMWARE_TYPE.UNDEFINED)
+            ActiveWindow.Type = iType
+        End Using
     End Sub
 
     Friend Sub PasteClipboard()
@@ -83,7 +91,8 @@ Public Class userctlEditor
     Friend Sub Find_Replace(ByVal strMode As String)
         bReplace = (strMode = "replace")
         If rtbEditor.SelectionLength > 0 Then strNewFind = rtbEditor.SelectedText
-        frmFind.ShowDialog(frmDalleTix)
+        If Application.OpenForms("frmFind") IsNot Nothing Then frmFind.Close()  'so it starts again in this mode
+        frmFind.Show(frmDalleTix)       'modeless and on top, as frmFind moves the focus to the match
     End Sub
 
     Friend Sub Find_Next()
@@ -91,6 +100,8 @@ Public Class userctlEditor
             Find_Replace("find")
         ElseIf rtbEditor.Find(strNewFind, rtbEditor.SelectionStart + rtbEditor.SelectionLength, RichTextBoxFinds.WholeWord) >= 0 Then
             rtbEditor.ScrollToCaret()
+        ElseIf MDMsgBox("At end of program, continue from begining?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Find Results", False, "") = MsgBoxResult.Yes Then
+            If rtbEditor.Find(strNewFind, 0, RichTextBoxFinds.WholeWord) >= 0 Then rtbEditor.ScrollToCaret()
         End If
     End Sub
 
