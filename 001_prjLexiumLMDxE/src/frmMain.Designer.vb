@@ -81,7 +81,7 @@ Partial Class frmMain
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.MaximizeBox = False
         Me.Name = "frmMain"
-        Me.Text = "Lexium MDrive Ethernet"
+        Me.Text = "Ethernet Interface"
         Me.ResumeLayout(False)
         Me.PerformLayout()
     End Sub

@@ -321,7 +321,7 @@ namespace prjLexiumLMDxP
 			Controls.Add(StatusStrip1);
 			MainMenuStrip = MenuStrip1;
 			Name = "frmMain";
-			Text = "MDrive Parameters";
+			Text = "Drive Parameters";
 			ClientSize = new Size(1000, 615);
 			Icon = (Icon)resources.GetObject("$this.Icon");
 

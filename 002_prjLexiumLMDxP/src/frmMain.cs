@@ -79,7 +79,7 @@ namespace prjLexiumLMDxP
 			}
 		}
 
-		/// <summary>Reads a saved parameter set, one element per mnemonic (&lt;MDrive&gt;&lt;MM&gt;2&lt;/MM&gt;…), into the stored values and shows it.</summary>
+		/// <summary>Reads a saved parameter set, one element per mnemonic (&lt;Drive&gt;&lt;MM&gt;2&lt;/MM&gt;…), into the stored values and shows it.</summary>
 		internal void RestoreFile(string strFile)
 		{
 			var doc = new XmlDocument();

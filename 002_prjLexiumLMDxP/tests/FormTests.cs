@@ -103,7 +103,7 @@ namespace LMDxP.Tests
 		public void RestoreShowsSavedFileOutOfTableInRed()
 		{
 			string file = Path.GetTempFileName();
-			File.WriteAllText(file, "<MDrive><MM>2</MM><EM>9</EM><BD>19</BD><DN>A</DN><RC>33</RC><MSEL>3</MSEL><LD>10</LD><LG>20</LG><AO>5</AO><TQ>0</TQ></MDrive>");
+			File.WriteAllText(file, "<Drive><MM>2</MM><EM>9</EM><BD>19</BD><DN>A</DN><RC>33</RC><MSEL>3</MSEL><LD>10</LD><LG>20</LG><AO>5</AO><TQ>0</TQ></Drive>");
 			using (var f = Open())
 			{
 				f.txtV.Text = f.txtFWVer.Text = "x";

@@ -18,7 +18,7 @@ Public Class frmNewDocument
         MaximizeBox = False : MinimizeBox = False : ShowInTaskbar = False
         StartPosition = FormStartPosition.CenterParent
         ClientSize = New Size(336, 140)
-        cboType.Items.AddRange(New String() {"Lexium MDrive (*.ixt)", "MAI (*.axt)", "MDI (*.mxt)", "Lynx (*.lxt)"})
+        cboType.Items.AddRange(New String() {"LMDxM (*.ixt)", "MAI (*.axt)", "MDI (*.mxt)", "LYNX/uLynx (*.lxt)"})
         cboType.SelectedIndex = 0
         Controls.AddRange(New Control() {New Label With {.Text = "Program type", .Bounds = New Rectangle(12, 15, 85, 21)}, cboType, _
                                          New Label With {.Text = "Name", .Bounds = New Rectangle(12, 45, 85, 21)}, txtName, ckbNewWin, btnOK, btnCancel})
