@@ -46,7 +46,9 @@ Public Class frmTFTP
         Application.DoEvents()
     End Sub
 
-    Private Sub frmTFTP_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles Me.HelpRequested
+    Private Sub frmTFTP_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles Me.HelpRequested, txtMessage.HelpRequested, cboTFTPpath.HelpRequested, _
+        cmdBrowse.HelpRequested, cmdClearText.HelpRequested, cmdHelp.HelpRequested, cmdQuit.HelpRequested, chkChinese.HelpRequested
+        hlpevent.Handled = True     'Mono raises F1 on the focused control only
         MsgBox("Be sure that any firewall/antivirus security utilities on the local machine" & ControlChars.CrLf & _
         "allow for exceptions for this executable to ports: 68,69, 502, 503 and 504.", MsgBoxStyle.Information, "Help")
     End Sub

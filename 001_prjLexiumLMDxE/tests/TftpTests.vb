@@ -171,8 +171,8 @@ Public Class TftpTests
         f.cmdHelp.PerformClick()
         Pump(1000, Function() msgs.Count > 0)
         Assert.Contains("Requires Adobe Reader or File not Found.", msgs.Single())
-        'F1 reaches the form as a help request
-        GetType(Control).GetMethod("OnHelpRequested", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {New HelpEventArgs(Drawing.Point.Empty)})
+        'F1: Mono raises the help request on the focused control only, not on the form
+        GetType(Control).GetMethod("OnHelpRequested", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.txtMessage, {New HelpEventArgs(Drawing.Point.Empty)})
         Pump(1000, Function() msgs.Count > 1)
         Assert.Contains("ports: 68,69, 502, 503 and 504", msgs(1))
         f.cmdQuit.PerformClick()

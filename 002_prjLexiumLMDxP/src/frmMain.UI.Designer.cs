@@ -363,6 +363,9 @@ namespace prjLexiumLMDxP
 			nupdnCA.ValueChanged += nupdnCA_ValueChanged;
 			nupdnCA2.ValueChanged += nupdnCA2_ValueChanged;
 			nupdnCC.ValueChanged += nupdnCC_ValueChanged;
+			// The boxes beside the table-valued up-downs show their values' text from the start: a read of an equal value raises no ValueChanged
+			nupdnCM_ValueChanged(nupdnCM, System.EventArgs.Empty); nupdnFM_ValueChanged(nupdnFM, System.EventArgs.Empty);
+			nupdnEA_ValueChanged(nupdnEA, System.EventArgs.Empty); nupdnAS_ValueChanged(nupdnAS, System.EventArgs.Empty);
 		}
 	}
 }

@@ -607,9 +607,9 @@ Public Module StartUpModule
         Return DialogResult.Yes
     End Function
 
-    'Copies a file about to be overwritten into the Backup folder of the user directory
+    'Copies a file about to be overwritten into the Backup folder beside it
     Public Sub Backup_File(ByVal strFile As String)
-        Dim strDir As String = Path.Combine(strUser_Dir, "Backup")
+        Dim strDir As String = Path.Combine(Path.GetDirectoryName(Path.GetFullPath(strFile)), "Backup")
         Directory.CreateDirectory(strDir)
         File.Copy(strFile, Path.Combine(strDir, Path.GetFileName(strFile)), True)
     End Sub

@@ -549,7 +549,7 @@ Partial Public Class frmDalleTix
             QuerySaveEdit(iActiveDoc, Doc_Win(iActiveDoc).Name)
         End If
         ' The old title is kept so the window list entry can be renamed.
-        strOrig = NE(iActiveDoc).Text
+        strOrig = NE(iActiveDoc).strFindName()
 
         Doc_Win(iActiveDoc).Name = strFile
         curFile = My.Computer.FileSystem.GetFileInfo(Doc_Win(iActiveDoc).Name)

@@ -116,7 +116,7 @@ Public Class frmEdit
     ''' <summary>
     ''' Drops the " *" suffix and what follows, e.g. "Pgm1 *" gives "Pgm1".
     ''' </summary>
-    Private Function strFindName() As String
+    Friend Function strFindName() As String
         Dim strTemp As String = Me.Text
         Dim iPos As Integer = InStr(1, Me.Text, " *")
         If iPos > 0 Then strTemp = Mid(Me.Text, 1, iPos - 1)

@@ -3,7 +3,7 @@ Imports System.Windows.Forms.RichTextBoxFinds
 
 Public Class frmFind
     Dim iIndex As Integer
-    Dim Pattern As System.Windows.Forms.RichTextBoxFinds
+    Friend Shared Pattern As System.Windows.Forms.RichTextBoxFinds = System.Windows.Forms.RichTextBoxFinds.WholeWord   'kept for Find Next
     Dim bLoaded As Boolean = False
     Dim strOldFind As String = ""
     Dim strOldReplace As String = ""

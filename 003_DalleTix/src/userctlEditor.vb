@@ -98,10 +98,10 @@ Public Class userctlEditor
     Friend Sub Find_Next()
         If strNewFind.Length = 0 Then
             Find_Replace("find")
-        ElseIf rtbEditor.Find(strNewFind, rtbEditor.SelectionStart + rtbEditor.SelectionLength, RichTextBoxFinds.WholeWord) >= 0 Then
+        ElseIf rtbEditor.Find(strNewFind, rtbEditor.SelectionStart + rtbEditor.SelectionLength, frmFind.Pattern) >= 0 Then
             rtbEditor.ScrollToCaret()
         ElseIf MDMsgBox("At end of program, continue from begining?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Find Results", False, "") = MsgBoxResult.Yes Then
-            If rtbEditor.Find(strNewFind, 0, RichTextBoxFinds.WholeWord) >= 0 Then rtbEditor.ScrollToCaret()
+            If rtbEditor.Find(strNewFind, 0, frmFind.Pattern) >= 0 Then rtbEditor.ScrollToCaret()
         End If
     End Sub
 

@@ -142,6 +142,10 @@ Public Class EditWindowTests
         Assert.Equal("At end of program, continue from begining?", msgs.Single)
         D.btnFind.PerformClick()
         Assert.Equal(5, Ed.SelectionStart)
+        D.btnCancel.PerformClick()
+        Ed.Select(0, 0)
+        F.findnext.PerformClick()           'Ctrl+N searches as the last search did
+        Assert.Equal(5, Ed.SelectionStart)
     End Sub
 
     <Fact>

@@ -129,8 +129,21 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub ReopenOverAChangedProgramAnsweredNoKeepsTheWindowListed()
+        Dim p1 = Prog("p1.axt", "SL 5")
+        Dim p2 = Prog("p2.ixt", "VA X = 2")
+        Start(p1, p2)
+        NE(2).Close()                                           'p2 stays in the file history
+        CTLe(1).rtbEditor.SelectedText = "H" & vbLf             'changed: the title ends in " *"
+        F.mnuFile.DropDownItems.Cast(Of ToolStripItem).First(Function(m) m.Text.EndsWith("p2.ixt")).PerformClick()   'save? No
+        Assert.StartsWith("Save Changes to", msgs.Single)
+        Assert.Equal({"p2.ixt"}, Windows.Skip(1).Take(WindowCt).Select(Function(w) w.Name))
+    End Sub
+
+    <Fact>
     Public Sub SaveBacksUpTheOldFileWritesTheProgramAndClearsTheMark()
-        Dim p1 = Prog("p1.ixt", "H")
+        Directory.CreateDirectory(Path.Combine(dir, "sub"))    'the backup goes beside the file, not into the last folder used
+        Dim p1 = Prog(Path.Combine("sub", "p1.ixt"), "H")
         Start(p1)
         CTLe(1).rtbEditor.Select(0, 0)
         CTLe(1).rtbEditor.SelectedText = "MA 5" & vbLf
@@ -138,7 +151,7 @@ Public Class EditorTests
         Assert.Equal("p1.ixt *", NE(1).Text)
         F.mnuSave.PerformClick()
         Assert.Equal({"MA 5", "H"}, File.ReadAllLines(p1))
-        Assert.Equal({"H"}, File.ReadAllLines(Path.Combine(dir, "Backup", "p1.ixt")))
+        Assert.Equal({"H"}, File.ReadAllLines(Path.Combine(dir, "sub", "Backup", "p1.ixt")))
         Assert.False(Doc_Win(1).Changed)
         Assert.Equal("p1.ixt", NE(1).Text)
     End Sub
