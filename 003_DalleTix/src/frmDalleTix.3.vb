@@ -560,6 +560,7 @@ Partial Public Class frmDalleTix
         ' entry is always renamed.
         If strOrig <> curFile.Name Then
             Rename_Windows_Item(strOrig, curFile.Name)
+            Rename_WindowList_Item(strOrig, curFile.Name)
             System.Windows.Forms.Application.DoEvents()
         End If
         If iVALNOTRATerm_Full_Name <> 0 Then

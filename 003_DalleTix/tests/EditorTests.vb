@@ -138,6 +138,7 @@ Public Class EditorTests
         F.mnuFile.DropDownItems.Cast(Of ToolStripItem).First(Function(m) m.Text.EndsWith("p2.ixt")).PerformClick()   'save? No
         Assert.StartsWith("Save Changes to", msgs.Single)
         Assert.Equal({"p2.ixt"}, Windows.Skip(1).Take(WindowCt).Select(Function(w) w.Name))
+        Assert.Equal("p2.ixt", F.mnuWindow.DropDownItems(F.mnuWindow.DropDownItems.Count - 1).Text)
     End Sub
 
     <Fact>
