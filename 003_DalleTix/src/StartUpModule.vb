@@ -359,6 +359,37 @@ Public Module StartUpModule
     Public MA_ATweak() As Decimal = {0D, 0D, 0.0167D, 0.0182D, 0D}
     Public MA_DTweak() As Decimal = {0D, 0D, 0.0167D, 0.0182D, 0D}
     Public MSELs() As Integer = {1, 2, 4, 5, 8, 10, 16, 25, 32, 50, 64, 100, 108, 125, 127, 128, 180, 200, 250, 256}
+
+    'The analyzer's settings and stored sets, kept in the settings file's section MotionAnalyzer
+    Private ReadOnly strMAKeys() As String = {"MA_LEFT", "MA_TOP", "MA_VM", "MA_VS", "MA_VI", "MA_A", "MA_D", "MA_S", "MA_SA", "MA_STPS_REV", "MA_MTRENC", _
+        "MA_SC", "MA_ENCEN", "MA_COLOR", "MA_SEPS", "MA_AT", "MA_DT", "MA_AJ", "MA_DJ", "MA_MS", "MA_ENCLINES", "MA_LMMENCLINES", "MA_UNITS", "MA_GRAPH", _
+        "MA_DRVTYP", "MA_SS_Ct", "MA_SS_Ptr", "bSCurves", "bTweaks"}
+    Private ReadOnly IC As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
+
+    Private Sub Read_MA_Settings()
+        For Each strKey As String In strMAKeys
+            Dim fi As Reflection.FieldInfo = GetType(StartUpModule).GetField(strKey)
+            fi.SetValue(Nothing, Convert.ChangeType(GetIniString("MotionAnalyzer", strKey, Convert.ToString(fi.GetValue(Nothing), IC)), fi.FieldType, IC))
+        Next
+        ReDim MA_StoredSettings(MA_SS_Ct)
+        For i As Integer = 1 To MA_SS_Ct
+            Dim strV() As String = GetIniString("MotionAnalyzer", "Set" & i, "").Split(","c)
+            Dim fis() As Reflection.FieldInfo = GetType(MTN_ANALYZER).GetFields()
+            MA_StoredSettings(i) = New MTN_ANALYZER
+            For k As Integer = 0 To fis.Length - 1
+                fis(k).SetValue(MA_StoredSettings(i), Convert.ChangeType(strV(k), fis(k).FieldType, IC))
+            Next
+        Next
+    End Sub
+
+    Private Sub Write_MA_Settings(ByVal S As Dictionary(Of String, String))
+        For Each strKey As String In strMAKeys
+            S(strKey) = Convert.ToString(GetType(StartUpModule).GetField(strKey).GetValue(Nothing), IC)
+        Next
+        For i As Integer = 1 To MA_SS_Ct
+            S("Set" & i) = String.Join(",", GetType(MTN_ANALYZER).GetFields().Select(Function(fi) Convert.ToString(fi.GetValue(MA_StoredSettings(i)), IC)))
+        Next
+    End Sub
 #End Region
 
 #Region "Start and settings file"
@@ -484,6 +515,7 @@ Public Module StartUpModule
                 Next
             End With
         Next
+        Read_MA_Settings()
     End Sub
 
     'Writes the settings file strINI_FileName (.ltm INI or .ltmx XML) from the running program
@@ -537,6 +569,7 @@ Public Module StartUpModule
                 Next
             End With
         Next
+        Write_MA_Settings(Sec("MotionAnalyzer"))
         WriteSettingsFile(strINI_FileName, D)
     End Sub
 #End Region
@@ -771,8 +804,32 @@ Public Module StartUpModule
         Return New FIELD
     End Function
 
+    'Fills iATable (bAccel) or iDTable with the acceleration of each of the 256 steps of a ramp at
+    'dRate. Type 1 is linear (dRate throughout); 2 is an S-curve whose acceleration rises from 0 and
+    'falls back in straight lines, 3 one where it rises and falls as a half cosine. The jerk iJerk
+    '(0-127) shortens that rise and fall from half the ramp each to almost nothing. The curve peaks
+    'at dRate, so the ramp takes dAFactor (dDFactor) times as long as a linear one, stretched further
+    'by the type's tweak MA_ATweak (MA_DTweak); the table's mean is dRate over that factor. Returns
+    'the text of the type's tooltip.
     Public Function Fill_SCurve_AD_Table(ByVal bAccel As Boolean, ByVal dRate As Double, ByVal iType As Integer, ByVal iJerk As Integer) As String
-        Return ""
+        Dim dShape(256) As Double, dMean As Double
+        Dim dRise As Double = (128 - Math.Min(Math.Max(iJerk, 0), 127)) / 256
+        For i As Integer = 0 To 256
+            Dim dX As Double = (Math.Min(i, 255) + 0.5) / 256
+            Dim dU As Double = Math.Min(1, Math.Min(dX, 1 - dX) / dRise)
+            dShape(i) = If(iType = 2, dU, If(iType = 3, (1 - Math.Cos(Math.PI * dU)) / 2, 1))
+            If i < 256 Then dMean += dShape(i) / 256
+        Next
+        Dim dTweak() As Decimal = If(bAccel, MA_ATweak, MA_DTweak)
+        Dim dFactor As Double = 1 / dMean + If(iType >= 0 AndAlso iType <= UBound(dTweak), dTweak(iType), 0)
+        Dim dTable() As Double = dShape.Select(Function(d) dRate / dFactor * d / dMean).ToArray
+        If bAccel Then
+            iATable = dTable : dAFactor = dFactor
+        Else
+            iDTable = dTable : dDFactor = dFactor
+        End If
+        Return If(bAccel, "Accel", "Decel") & " Type " & iType & ": " & If(iType = 2, "S-Curve, straight jerk", If(iType = 3, "S-Curve, cosine jerk", "Linear")) & _
+            If(iType = 2 Or iType = 3, "; Jerk " & iJerk, "") & "; Time x " & dFactor.ToString("0.0000")
     End Function
 
     Public Sub Fill_UV1_with_UV2(ByRef UV1 As USER_VAR, ByVal UV2 As USER_VAR)

@@ -7,6 +7,12 @@ Partial Public Class frmMotionAnalyzer
 		If bSCurves Then
 			ckbSCurves.Visible = True
 		End If
+		' Mono's text boxes bring a menu of their own that hides the result and input menus
+		For Each C As Control In gbxResults.Controls.Cast(Of Control).Concat(gbxData.Controls.OfType(Of NumericUpDown).SelectMany(Function(N) N.Controls.Cast(Of Control)))
+			C.ContextMenu = Nothing
+		Next
+		' Mono closes no owned form before its owner: close with it, so that quitting keeps the settings
+		AddHandler frmDalleTix.FormClosing, Sub(o, ev) If Not ev.Cancel And Not IsDisposed Then Close()
 		ClearResults()
 		Me.Left = MA_LEFT
 		Me.Top = MA_TOP
