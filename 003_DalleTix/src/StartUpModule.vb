@@ -328,6 +328,8 @@ Public Module StartUpModule
     Public GlobalIO10 As New IO_PORT, GlobalIO11 As New IO_PORT, GlobalIO12 As New IO_PORT, GlobalIO13 As New IO_PORT
     Public MECs(0), AECs(0), IECs(0), IAECs(0), LMECs(0), PECs(0), MMECs(0), LECs(0) As ErrCode
     Public MRWVars(), ARWVars(), LARWVars(), IRWVars() As String
+    Private DrvWords()() As String             'drive words per drive type (strDrvWords)
+    Public GlobalVFs(0) As MCode_VAR           'the drive's variables for a terminal's assistant (InitSettings)
     Public TBL() As TABLE
     Public PRTFMT As PR_FORMAT
     Public lCurPos, lCurVel As Double
@@ -712,10 +714,12 @@ Public Module StartUpModule
     End Function
 
     'Emits one program line: into the active editor at the caret (indented, reserved words and the
-    'comment coloured), or to the drive through the active terminal
+    'comment coloured), keeping the program state the dialogs read back (Keep_Program_State), or to
+    'the drive through the active terminal (without the comment), keeping the values it sets there
     Public Sub MakeLoad_Cmd(ByVal strCmd As String, ByVal strComment As String, ByVal bB3 As Boolean, ByVal bB4 As Boolean)
         If ActiveWindow.Type = WinType.COMM Then
             NT(iActiveCom).CTLt.imsComm.Output = strCmd & vbCr
+            Set_Values(GlobalVFs, strCmd)
             Exit Sub
         End If
         Dim Ed As userctlEditor = CTLe(iActiveDoc)
@@ -725,10 +729,24 @@ Public Module StartUpModule
         Dim iQuote As Integer = strLine.IndexOf("'"c)
         Dim strCode As String = If(iQuote < 0, strLine, strLine.Substring(0, iQuote))
         With Ed.rtbEditor
+            If .TextLength = 0 Then     'a program written from its start: its state starts afresh
+                ReDim Ed.GlobalUV(0), Ed.LocalUV(0), Ed.ProgUV(0)
+                Ed.iGlobalUV_Ct = 0 : Ed.iLocalUV_Ct = 0 : Ed.iProgUV_Ct = 0
+                Ed.SetDeviceSettings(True)
+                bPgmming(iActiveDoc) = False : bGlobal(iActiveDoc) = True
+            End If
+            Dim iLines As Integer = .GetLineFromCharIndex(.TextLength)
             .SelectionLength = 0
             If .SelectionStart > 0 AndAlso .Text(.SelectionStart - 1) <> vbLf Then .SelectedText = vbLf
             Dim iStart As Integer = .SelectionStart
             .SelectedText = strLine & vbLf
+            'Labels below the new line move down with their lines (numbered from 1)
+            Dim iLine As Integer = .GetLineFromCharIndex(iStart) + 1
+            iLines = .GetLineFromCharIndex(.TextLength) - iLines
+            For i As Integer = 1 To UBound(Ed.ProgUV)
+                If Val(Ed.ProgUV(i).UV_Value) >= iLine Then Ed.ProgUV(i).UV_Value = Val(Ed.ProgUV(i).UV_Value) + iLines
+            Next
+            Keep_Program_State(Ed, strCode, If(iQuote < 0, "", strLine.Substring(iQuote + 1).Trim), iLine)
             'Colour the inserted line: reserved words, then the comment, by selecting each range
             For Each M As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(strCode, "\w+")
                 .Select(iStart + M.Index, M.Length)
@@ -742,29 +760,185 @@ Public Module StartUpModule
             .SelectionColor = Ed.DOCView.FColor
         End With
     End Sub
+
+    'Keeps what program line iLine (its code and comment) sets, as the dialogs read it back: a label
+    '(LB name: ProgUV, value the line number), a user variable (VA name [= value]: where that name is
+    'already, else GlobalUV or LocalUV by bGlobal), a programming block (PG n, n > 0: bPgmming and
+    'local variables; PG alone ends it) and numbers given to a variable (name = v[, v2[, v3]]).
+    Private Sub Keep_Program_State(ByVal Ed As userctlEditor, ByVal strCode As String, ByVal strComment As String, ByVal iLine As Integer)
+        Dim M As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(strCode, "^\s*(\w+)\s*(\w*)\s*=?\s*(.*?)\s*$")
+        If Not M.Success Then Exit Sub
+        Dim strName As String = M.Groups(2).Value.ToUpper, strValue As String = M.Groups(3).Value
+        Select Case M.Groups(1).Value.ToUpper
+            Case "LB"
+                If strName.Length > 0 Then Keep_UV(Ed.ProgUV, Ed.iProgUV_Ct, strName, iLine.ToString, strComment)
+            Case "VA"
+                If strName.Length = 0 Then Exit Sub
+                If Not IsNumeric(strValue) Then strValue = "0"
+                If If(iFindUV(Ed.GlobalUV, strName) > 0, False, iFindUV(Ed.LocalUV, strName) > 0 Or Not bGlobal(iActiveDoc)) Then
+                    Keep_UV(Ed.LocalUV, Ed.iLocalUV_Ct, strName, strValue, strComment)
+                Else
+                    Keep_UV(Ed.GlobalUV, Ed.iGlobalUV_Ct, strName, strValue, strComment)
+                End If
+            Case "PG"
+                bPgmming(iActiveDoc) = Val(strName & strValue) > 0
+                bGlobal(iActiveDoc) = Not bPgmming(iActiveDoc)
+            Case Else
+                Dim F As FNDLBL = Ed.flFindLabel(M.Groups(1).Value)
+                If F.Table = 4 Then
+                    Set_Values(Ed.DVFs, strCode)
+                ElseIf F.Table = 1 Or F.Table = 2 Then
+                    If IsNumeric(strName & strValue) Then Ed.strReadSet_Var(False, M.Groups(1).Value, strName & strValue)
+                End If
+        End Select
+    End Sub
+
+    'Adds a label or user variable to a list, or updates the one of that name
+    Private Sub Keep_UV(ByRef UV() As USER_VAR, ByRef iCt As Integer, ByVal strName As String, ByVal strValue As String, ByVal strComment As String)
+        Dim i As Integer = iFindUV(UV, strName)
+        If i = 0 Then
+            i = UBound(UV) + 1
+            ReDim Preserve UV(i)
+            iCt = i
+        End If
+        UV(i) = New USER_VAR(strName, strValue, strComment)
+    End Sub
+
+    'Sets the values a line gives a writable drive variable of a table ("VM = 5000", "S1 = 16, 1, 1"),
+    'when they are numbers
+    Private Sub Set_Values(ByVal VFs() As MCode_VAR, ByVal strCode As String)
+        Dim M As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(strCode, "^\s*(\w+)\s*=?\s*(.*?)\s*$")
+        Dim i As Integer = iFindVF(VFs, M.Groups(1).Value)
+        Dim V() As String = M.Groups(2).Value.Split(","c)
+        If i = 0 OrElse VFs(i).IVF <> "v" OrElse VFs(i).RDWR <> "w" OrElse V.Length > 3 OrElse Not V.All(Function(x) IsNumeric(x)) Then Exit Sub
+        VFs(i).VAL = V(0).Trim
+        If V.Length > 1 Then VFs(i).VAL2 = V(1).Trim
+        If V.Length > 2 Then VFs(i).VAL3 = V(2).Trim
+    End Sub
 #End Region
 
 #Region "Assistant, simulator and analyzer helpers (finished with those parts)"
+    'Prepares what the assistant dialogs show for a drive type: GlobalVFs, the drive's variables at
+    'their defaults (what a terminal's dialogs read, through strRead_Var), and the Global* I/O ports
+    'from the S1-S13 settings, those of the active program when an editor is active
     Public Sub InitSettings(ByVal iDrvTyp As Integer)
+        FillVFs(GlobalVFs, strDrvWords(iDrvTyp))
+        Dim P() As IO_PORT = {Nothing, GlobalIO1, GlobalIO2, GlobalIO3, GlobalIO4, GlobalI5, Nothing, GlobalIO7, _
+                              GlobalIO8, GlobalIO9, GlobalIO10, GlobalIO11, GlobalIO12, GlobalIO13}
+        For i As Integer = 1 To 13
+            If P(i) Is Nothing Then Continue For
+            Dim S As MCode_VAR = GlobalVFs(iFindVF(GlobalVFs, "S" & i))
+            If ActiveWindow.Type = WinType.Document Then S = CTLe(iActiveDoc).mcRead_MCodeVar("S" & i)
+            P(i).IO_Type = Val(S.VAL) : P(i).IO_Active = Val(S.VAL2) : P(i).IO_SrcSnk = Val(S.VAL3)
+        Next
     End Sub
 
+    'Current value of a drive variable as the assistant dialogs show it: the active program's
+    '(editor) or the one last sent to the drive through the assistant (terminal); "Error" if unknown
+    Public Function strRead_Var(ByVal strVar As String) As String
+        If ActiveWindow.Type = WinType.Document Then Return CTLe(iActiveDoc).strReadSet_Var(True, strVar)
+        Dim i As Integer = iFindVF(GlobalVFs, strVar)
+        Return If(i > 0, GlobalVFs(i).VAL, "Error")
+    End Function
+
+    'Looks a name up, in any case. bLabel True: in the program of document iDoc, in this order its
+    'global user variables (Table 1: GlobalUV), local user variables (2: LocalUV), labels (3: ProgUV)
+    'and the drive's words (4: its variable table DVFs; the drive words of drive type iDevice when iDoc
+    'has no editor), then in the caller's list UV (1). bLabel False: in UV only (1). TblLoc is the
+    'index in that table (from 1); Table 0 and TblLoc 0: not found.
     Public Function wFindLabel(ByVal strName As String, ByVal bLabel As Boolean, ByVal UV() As USER_VAR, ByVal iDevice As Integer, ByVal iDoc As Integer) As FNDLBL
-        Return New FNDLBL
+        Dim F As New FNDLBL
+        If bLabel Then
+            If iDoc > 0 AndAlso iDoc <= UBound(CTLe) AndAlso CTLe(iDoc) IsNot Nothing Then
+                F = CTLe(iDoc).flFindLabel(strName)
+            Else
+                Dim VFs() As MCode_VAR = Nothing
+                FillVFs(VFs, strDrvWords(iDevice))
+                F.TblLoc = iFindVF(VFs, strName)
+                If F.TblLoc > 0 Then F.Table = 4
+            End If
+            If F.Table > 0 Then Return F
+        End If
+        F.TblLoc = iFindUV(UV, strName)
+        If F.TblLoc > 0 Then F.Table = 1
+        Return F
     End Function
 
+    'Index of a name (any case) in a label or user variable list, or 0
+    Public Function iFindUV(ByVal UV() As USER_VAR, ByVal strName As String) As Integer
+        If UV Is Nothing Then Return 0
+        For i As Integer = 1 To UBound(UV)
+            If String.Compare(UV(i).UV_Name, strName.Trim, True) = 0 Then Return i
+        Next
+        Return 0
+    End Function
+
+    'Index of a name (any case) in a variable table, or 0
+    Public Function iFindVF(ByVal VFs() As MCode_VAR, ByVal strName As String) As Integer
+        For i As Integer = 1 To UBound(VFs)
+            If String.Compare(VFs(i).CODE, strName.Trim, True) = 0 Then Return i
+        Next
+        Return 0
+    End Function
+
+    'A name the user may give a new label or variable: a letter, then letters, digits or "_", and no
+    'reserved word
     Public Function bTestLabel(ByVal strName As String) As Boolean
-        Return True
+        Return Text.RegularExpressions.Regex.IsMatch(strName, "^[A-Za-z][A-Za-z0-9_]*$") AndAlso Not bReservedWord(strName)
     End Function
 
+    'Fills a list with the names of a drive type's variables and flags
     Public Sub FillVars(ByVal cbo As ComboBox, ByVal iDevice As Integer)
         cbo.Items.Clear()
+        For Each strW As String In strDrvWords(iDevice)
+            If strW.Split(" "c)(1) = "v" Then cbo.Items.Add(strW.Split(" "c)(0))
+        Next
     End Sub
 
+    'Fills a list with the user variables of the simulated program
     Public Sub FillUserVars(ByVal cbo As ComboBox)
         cbo.Items.Clear()
+        With CTLe(iSimActDoc)
+            For i As Integer = 1 To .iGlobalUV_Ct : cbo.Items.Add(.GlobalUV(i).UV_Name) : Next
+            For i As Integer = 1 To .iLocalUV_Ct : cbo.Items.Add(.LocalUV(i).UV_Name) : Next
+        End With
     End Sub
 
+    'The drive words of a drive type (1-7; none for others), "NAME KIND ACCESS VAL [VAL2 [VAL3]]" as
+    'Words\DriveVars.txt lists them. The first call reads the file and fills the simulator's lists
+    'MRWVars (MDI), ARWVars (MAI), LARWVars (LMMxM) and IRWVars (LMDxM and LMDAM).
+    Public Function strDrvWords(ByVal iDevice As Integer) As String()
+        If DrvWords Is Nothing Then
+            Dim L(8) As List(Of String)
+            For i As Integer = 0 To 8 : L(i) = New List(Of String) : Next
+            Dim strFile As String = Path.Combine(strApp_Dir, "Words", "DriveVars.txt")
+            If File.Exists(strFile) Then
+                For Each strLine As String In File.ReadAllLines(strFile)
+                    Dim s() As String = strLine.Split(New Char() {" "c, ChrW(9)}, StringSplitOptions.RemoveEmptyEntries)
+                    If s.Length < 4 OrElse s(0).StartsWith("'") Then Continue For
+                    For Each c As Char In s(3)
+                        L(Val(c)).Add(String.Join(" ", s.Take(3).Concat(s.Skip(4))))
+                    Next
+                Next
+            End If
+            DrvWords = L.Select(Function(x) x.ToArray).ToArray
+            MRWVars = DrvWords(6) : ARWVars = DrvWords(5) : LARWVars = DrvWords(4) : IRWVars = DrvWords(1)
+        End If
+        If iDevice < 0 Or iDevice > 8 Then Return New String() {}
+        Return DrvWords(iDevice)
+    End Function
+
+    'Fills a variable table from drive words, each at its default value. Slot 0 stays empty, so that
+    'index 0 means "not found".
     Public Sub FillVFs(ByRef VFs() As MCode_VAR, ByVal strWords() As String)
+        If strWords Is Nothing Then strWords = New String() {}
+        ReDim VFs(strWords.Length)
+        VFs(0) = New MCode_VAR With {.CODE = "", .IVF = "", .RDWR = "", .VAL = "", .VAL2 = "", .VAL3 = ""}
+        For i As Integer = 1 To strWords.Length
+            Dim s As New List(Of String)(strWords(i - 1).Split(" "c))
+            Do While s.Count < 6 : s.Add("") : Loop
+            VFs(i) = New MCode_VAR With {.CODE = s(0), .IVF = s(1), .RDWR = s(2), .VAL = s(3), .VAL2 = s(4), .VAL3 = s(5)}
+        Next
     End Sub
 
     Public Function fdFindNextField(ByVal strLine As String, ByVal iPos As Integer) As FIELD

@@ -238,6 +238,8 @@ Partial Public Class frmDalleTix
 
     Private Sub ReturnFocusToActiveWindow()
 
+        ' A dialog that disposes itself instead of closing leaves the windows disabled on Mono.
+        For Each frmOpen As Form In Application.OpenForms : frmOpen.Enabled = True : Next
         ' Any type other than 1 is treated as a terminal.
         If ActiveWindow.Type = 1 Then
             Call ReturnFocusToEditor()

@@ -108,6 +108,10 @@ Partial Public Class frmDalleTix
 		My.Forms.frmTripEnables.Dispose()
 		My.Forms.frmTripMainPwrLoss.Dispose()
 		My.Forms.frmTripOnASStat.Dispose()
+		My.Forms.frmConfigIO.Dispose()
+		My.Forms.frmSet_MDI_MAI_Outputs.Dispose()
+		My.Forms.frmAttenOut.Dispose()
+		My.Forms.frmGlobalMDIIOSettings.Dispose()
 
 	End Sub
 	''' <summary>
@@ -186,13 +190,13 @@ Partial Public Class frmDalleTix
 				My.Forms.frmStartPgmming.ShowDialog(Me)
 			Else
 				' Ending a programming session sends "pg" with the "End of Program" text, then
-				' clears the programming and global flags of the active document only.
+				' clears the programming flag of the active document only; its new variables are global again.
 				strCmd = "pg"
 				MakeLoad_Cmd(strCmd, "End of Program", True, False)
 				.Text = "Start Programming"
 				gbGlobal.Text = "Global"
 				bPgmming(iActiveDoc) = False
-				bGlobal(iActiveDoc) = False
+				bGlobal(iActiveDoc) = True
 			End If
 		End With
 		ReturnFocusToActiveWindow()
@@ -374,6 +378,8 @@ Partial Public Class frmDalleTix
 
 				End If
 			Case 4
+				btnConfigInputs.Text = "Config. Input"
+				btnConfigOutputs.Visible = True
 				btnAttenOut.Visible = True
 				btnTripOnMainPwrLoss.Visible = True
 				btnConfigAnalog.Visible = False

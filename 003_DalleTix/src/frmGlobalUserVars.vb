@@ -37,7 +37,7 @@ Private Sub btnNew_Click(ByVal sender As System.Object, ByVal e As System.EventA
         ' A non-zero entry marks the slot for sending; slots start at 1, so the index stored here
         ' is never zero.
         iChanges(iLabelCT) = iLabelCT       'need to dim user changes
-    ElseIf sTest.TblLoc < 4 Then
+    ElseIf sTest.Table = 1 Then
         i = StartUpModule.MDMsgBox("Label already exists. Overwrite?", MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo, "Global Label", False, "")
         If i = vbYes Then
             sTest.TblLoc = StartUpModule.wFindLabel(txtName.Text, False, LclUV, StartUpModule.ANSI_Win(StartUpModule.iActiveCom).Device, StartUpModule.iActiveDoc).TblLoc

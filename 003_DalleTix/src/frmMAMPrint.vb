@@ -34,7 +34,7 @@ Public Class frmMAMPrint
             iValid = iValid Or &H4
             txtPrint.ForeColor = System.Drawing.Color.Black
         End If
-        AddToPrint(cboVariable.Text)
+        If e.KeyCode = Keys.Enter Then AddToPrint(cboVariable.Text)
     End Sub
     Private Sub btnSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSet.Click
         Dim strCmd As String

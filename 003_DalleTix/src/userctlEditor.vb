@@ -22,6 +22,7 @@ Public Class userctlEditor
     Friend BP(0) As BRKPT
     Friend ErLog(0) As ERROR_LOG
     Friend DVFs(0) As MCode_VAR
+    Private iVFsDevice As Integer = -1      'drive type DVFs holds (SetDeviceSettings)
     Friend TYPs(32) As String
     Friend WithEvents toggleBP As New ToolStripMenuItem("Toggle Breakpoint")
     Friend WithEvents clearBPs As New ToolStripMenuItem("Clear Breakpoints")
@@ -67,9 +68,26 @@ Public Class userctlEditor
         rtbEditor_ModifiedChanged(sender, e)
     End Sub
 
-    'Applies the device of the document (the simulator fills its variable table from it)
+    'Fills the variable table DVFs with the defaults of the document's drive type: always when bReset,
+    'else only when it was filled for another drive type (or not yet)
     Friend Sub SetDeviceSettings(ByVal bReset As Boolean)
+        Dim iDev As Integer = Doc_Win(iDoc()).Device
+        If Not bReset And iDev = iVFsDevice Then Exit Sub
+        FillVFs(DVFs, strDrvWords(iDev))
+        iVFsDevice = iDev
     End Sub
+
+    'Finds a name (any case) in this program: Table 1 GlobalUV, 2 LocalUV, 3 ProgUV (labels), 4 DVFs
+    '(the drive's words); TblLoc is its index there. Table 0: not found.
+    Friend Function flFindLabel(ByVal strName As String) As FNDLBL
+        SetDeviceSettings(False)
+        Dim F As New FNDLBL
+        For F.Table = 1 To 4
+            F.TblLoc = If(F.Table = 4, iFindVF(DVFs, strName), iFindUV({GlobalUV, LocalUV, ProgUV}(F.Table - 1), strName))
+            If F.TblLoc > 0 Then Return F
+        Next
+        Return New FNDLBL
+    End Function
 
     'Editor preferences dialog (font, indent, tabs, colours)
     Friend Sub Get_Set_Editor_Settings()
@@ -105,28 +123,35 @@ Public Class userctlEditor
         End If
     End Sub
 
-    'Reads (bRead) or sets the value of a drive variable in the program's variable table
+    'Reads (bRead) or sets the value a name has at this point of the program: a drive variable of
+    'DVFs (VAL; VAL2 and VAL3 too when given), a user variable, or a label (its line, read only).
+    'bFlag is not used. An unknown name gives "Error".
     Friend Function strReadSet_Var(ByVal bRead As Boolean, ByVal strVar As String, Optional ByVal strVal As String = "", _
                                    Optional ByVal bFlag As Boolean = True, Optional ByVal strVal2 As String = "", _
                                    Optional ByVal strVal3 As String = "") As String
-        For i As Integer = 0 To UBound(DVFs)
-            If String.Compare(DVFs(i).CODE, strVar, True) = 0 Then
+        Dim F As FNDLBL = flFindLabel(strVar)
+        Select Case F.Table
+            Case 1, 2
+                Dim UV() As USER_VAR = If(F.Table = 1, GlobalUV, LocalUV)
+                If Not bRead Then UV(F.TblLoc).UV_Value = strVal
+                Return UV(F.TblLoc).UV_Value
+            Case 3
+                Return ProgUV(F.TblLoc).UV_Value
+            Case 4
                 If Not bRead Then
-                    DVFs(i).VAL = strVal
-                    If strVal2.Length > 0 Then DVFs(i).VAL2 = strVal2
-                    If strVal3.Length > 0 Then DVFs(i).VAL3 = strVal3
+                    DVFs(F.TblLoc).VAL = strVal
+                    If Not String.IsNullOrEmpty(strVal2) Then DVFs(F.TblLoc).VAL2 = strVal2
+                    If Not String.IsNullOrEmpty(strVal3) Then DVFs(F.TblLoc).VAL3 = strVal3
                 End If
-                Return DVFs(i).VAL
-            End If
-        Next
-        Return "Error: " & strVar
+                Return DVFs(F.TblLoc).VAL
+        End Select
+        Return "Error"
     End Function
 
+    'The whole entry of a drive variable (the empty entry DVFs(0) when unknown)
     Friend Function mcRead_MCodeVar(ByVal strVar As String) As MCode_VAR
-        For i As Integer = 0 To UBound(DVFs)
-            If String.Compare(DVFs(i).CODE, strVar, True) = 0 Then Return DVFs(i)
-        Next
-        Return New MCode_VAR
+        SetDeviceSettings(False)
+        Return DVFs(iFindVF(DVFs, strVar))
     End Function
 
     'Simulator members, finished with the simulator
