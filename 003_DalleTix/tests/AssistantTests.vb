@@ -62,6 +62,12 @@ Public Class AssistantTests
         Application.DoEvents()
     End Sub
 
+    'Starts as Start does, then shows the assistant of the active program's drive type
+    Private Sub StartAssistant(ParamArray progs()() As String)
+        Start(progs)
+        F.mnuAssistant.PerformClick()
+    End Sub
+
     Private Sub Activate(i As Integer)
         F.mnuWindow.DropDownItems(CStr(i)).PerformClick()
         Application.DoEvents()
@@ -95,8 +101,7 @@ Public Class AssistantTests
 
     <Fact>
     Public Sub StartProgrammingWritesPgAndLabelAndEndProgrammingEndAndReturnWriteTheirs()
-        Start({"p1.mxt", "6", "VA GV = 1"})
-        F.mnuAssistant.PerformClick()
+        StartAssistant({"p1.mxt", "6", "VA GV = 1"})
         fills.Enqueue(Sub(d As frmStartPgmming)
                           d.txtLabel.Text = "main"
                           d.txtComment.Text = "main program"
@@ -122,8 +127,7 @@ Public Class AssistantTests
 
     <Fact>
     Public Sub StartProgrammingRefusesAUsedOrReservedLabelAndABadAddressAndCancelWritesNothing()
-        Start({"p1.mxt", "6", "LB ONE"})
-        F.mnuAssistant.PerformClick()
+        StartAssistant({"p1.mxt", "6", "LB ONE"})
         Dim colours As New List(Of Color)
         For Each strTry As String In {"one", "vm", "2x"}
             Dim s = strTry
@@ -148,8 +152,7 @@ Public Class AssistantTests
 
     <Fact>
     Public Sub UserVariablesRefusesAReservedWordAndSetWritesTheNewVariable()
-        Start({"p1.mxt", "6", "VA GV = 1"})
-        F.mnuAssistant.PerformClick()
+        StartAssistant({"p1.mxt", "6", "VA GV = 1"})
         fills.Enqueue(Sub(d As frmGlobalUserVars)
                           Assert.Equal("GV", d.lvGlobalUV.Items(0).Text)
                           d.txtName.Text = "VM" : d.btnNew.PerformClick()
@@ -166,8 +169,7 @@ Public Class AssistantTests
 
     <Fact>
     Public Sub MamPrintWritesThePrLineOfThePickedAndTypedVariables()
-        Start({"p1.ixt", "7", "H"})
-        F.mnuAssistant.PerformClick()
+        StartAssistant({"p1.ixt", "7", "H"})
         fills.Enqueue(Sub(d As frmMAMPrint)
                           d.cboVariable.SelectedItem = "VM"
                           d.cboVariable.Text = "XY"
@@ -182,8 +184,7 @@ Public Class AssistantTests
 
     <Fact>
     Public Sub EncoderAndMdiIoSettingsShowTheProgramsCurrentValues()
-        Start({"p1.mxt", "6", "EE = 1", "DB = 5", "SF = 20 'stall", "S1 = 16, 1, 1", "PM = x"})
-        F.mnuAssistant.PerformClick()
+        StartAssistant({"p1.mxt", "6", "EE = 1", "DB = 5", "SF = 20 'stall", "S1 = 16, 1, 1", "PM = x"})
         Dim shown As New List(Of Object)
         fills.Enqueue(Sub(d As frmEncoder)
                           shown.AddRange({d.ckbEncEnable.Checked, d.nudEncDeadBand.Value, d.nudStallFactor.Value, d.ckbPM.Checked})
