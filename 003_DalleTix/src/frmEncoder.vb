@@ -24,19 +24,19 @@ Public Class frmEncoder
     Private Sub frmEncoder_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim EdBox As userctlEditor = CTLe(iActiveDoc)
 
-        bEnableEnc = EdBox.strReadSet_Var(True, "ee", "", True, "", "")
-        iEncDB = EdBox.strReadSet_Var(True, "db", "", True, "", "")
-        If Doc_Win(iActiveDoc).Device = 4 Then
-            iEncLines = EdBox.strReadSet_Var(True, "el", "", True, "", "")
+        bEnableEnc = strRead_Var("ee")
+        iEncDB = strRead_Var("db")
+        If AssistantTypes.DrvTyp = 4 Then
+            iEncLines = strRead_Var("el")
         Else
             ' The encoder-lines row is hidden for other devices and El is never sent for them.
             ' This value is still put in the box, where it passes the check and keeps bit 64
             ' valid.
             iEncLines = 1000
         End If
-        iStallFactor = EdBox.strReadSet_Var(True, "sf", "", True, "", "")
-        bStallMode = EdBox.strReadSet_Var(True, "sm", "", True, "", "")
-        bEnablePM = EdBox.strReadSet_Var(True, "pm", "", True, "", "")
+        iStallFactor = strRead_Var("sf")
+        bStallMode = strRead_Var("sm")
+        bEnablePM = strRead_Var("pm")
 
         ' The fields are read before the controls are filled, so each change handler sees the
         ' loaded value and leaves its change bit clear.
@@ -63,7 +63,7 @@ Public Class frmEncoder
 
         ' Closes the gap left by the hidden row. With iDelta at 30, btnSet moves from 330 to 300
         ' and the form is 30 pixels shorter.
-        If Doc_Win(iActiveDoc).Device <> 4 Then
+        If AssistantTypes.DrvTyp <> 4 Then
             Label8.Visible = False
             txtEncLines.Visible = False
             Label1.Top -= iDelta
@@ -223,9 +223,9 @@ Public Class frmEncoder
         If iValid = 127 Then
             ' The label is sent first, so it comes before the setting commands.
             If iChanges And 32 Then     'Label changed
-                MakeLoad_Cmd("Lb " & PgmUV.UV_Name, PgmUV.UV_Comment, True, False)
+                MakeLoad_Cmd("Lb " & PgmUV.UV_Name, txtPgmComment.Text, True, False)
             End If
-            If Doc_Win(iActiveDoc).Device = 4 Then
+            If AssistantTypes.DrvTyp = 4 Then
                 If (iChanges And 64) Or ForceSend Then
                     MakeLoad_Cmd("El = " & txtEncLines.Text, sComment, True, False)
                     sComment = ""

@@ -1,4 +1,5 @@
-'Assistant dialog shell, finished in its own issue
+''' <summary>
+''' Set Position Counter: "P = n" (the field and its line come from frmMotionDialog).
+''' </summary>
 Public Class frmSetPosition
-    Inherits Form
 End Class
