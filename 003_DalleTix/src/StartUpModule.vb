@@ -326,7 +326,8 @@ Public Module StartUpModule
     Public GlobalIO1 As New IO_PORT, GlobalIO2 As New IO_PORT, GlobalIO3 As New IO_PORT, GlobalIO4 As New IO_PORT
     Public GlobalI5 As New IO_PORT, GlobalIO7 As New IO_PORT, GlobalIO8 As New IO_PORT, GlobalIO9 As New IO_PORT
     Public GlobalIO10 As New IO_PORT, GlobalIO11 As New IO_PORT, GlobalIO12 As New IO_PORT, GlobalIO13 As New IO_PORT
-    Public MECs(0), AECs(0), IECs(0), IAECs(0), LMECs(0), PECs(0), MMECs(0), LECs(0) As ErrCode
+    Public MECs() As ErrCode = ErrTable(14), AECs() As ErrCode = ErrTable(14), IECs() As ErrCode = ErrTable(14), IAECs() As ErrCode = ErrTable(14)
+    Public LMECs() As ErrCode = ErrTable(14), PECs() As ErrCode = ErrTable(3), MMECs() As ErrCode = ErrTable(14), LECs() As ErrCode = ErrTable(14)
     Public MRWVars(), ARWVars(), LARWVars(), IRWVars() As String
     Public TBL() As TABLE
     Public PRTFMT As PR_FORMAT
@@ -390,6 +391,20 @@ Public Module StartUpModule
             S("Set" & i) = String.Join(",", GetType(MTN_ANALYZER).GetFields().Select(Function(fi) Convert.ToString(fi.GetValue(MA_StoredSettings(i)), IC)))
         Next
     End Sub
+#End Region
+
+#Region "Error codes of the drives' programs (frmErrorLists, the simulator)"
+    'The first iCt error codes, from 1 (slot 0 is "no error"): every program drive knows the 14, the
+    'LMDxP answers the first three only
+    Private Function ErrTable(ByVal iCt As Integer) As ErrCode()
+        Dim strCodes() As String = {"0,,No error", "1,BAD_UVAR,Unknown command, label or user variable", "2,BAD_DATA,Bad or out-of-range value", _
+            "3,VAR_RDONLY,Variable or flag is read-only", "4,STACK_FULL,Program stack full (too many calls)", "5,ILLEGAL_ADDR,Illegal program address", _
+            "6,NOT_IO_TYP,Illegal type for this I/O point", "7,PREV_DFND,I/O type already given to another point", _
+            "8,ILLEGAL_MTR_ENC,Motor/encoder ratio (MS * 200 / (EL * 4)) below 2", "9,VM_VI_VEL,Velocity out of range", _
+            "10,NO_HOME_SW,Home switch not defined", "11,HOME_LIMIT,Home not found between the limits", "12,MTN_STOPPED,Motion stopped by the stop input", _
+            "13,LIMIT_M_STP,Minus limit switch active", "14,LIMIT_P_STP,Plus limit switch active"}
+        Return strCodes.Take(iCt + 1).Select(Function(strC) strC.Split({","c}, 3)).Select(Function(strF) New ErrCode With {.Code = strF(0), .Name = strF(1), .Description = strF(2)}).ToArray
+    End Function
 #End Region
 
 #Region "Start and settings file"
@@ -800,8 +815,23 @@ Public Module StartUpModule
     Public Sub FillVFs(ByRef VFs() As MCode_VAR, ByVal strWords() As String)
     End Sub
 
+    'The simulator's tokenizer: the field of strLine that starts at iPos (1-based). A name, an index
+    'in parentheses kept with it (s(n)), is VAR; a number NUM; an operator OP (<=, >=, <> as one); a
+    'run of blanks 3; a comment to the end of the line 5; a quoted string with its quotes, "" standing
+    'for one quote, 6; a comma 7; a semicolon 8; a line break, or the end of the line, 10; any other
+    'character 9.
     Public Function fdFindNextField(ByVal strLine As String, ByVal iPos As Integer) As FIELD
-        Return New FIELD
+        Dim fd As New FIELD With {.Field = "", .Type = 10}
+        If iPos > Len(strLine) Then Return fd
+        Dim iTypes() As Integer = {0, VAR, NUM, OP, 3, 5, 6, 7, 8, 10}
+        Dim M As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(strLine.Substring(iPos - 1), _
+            "^(?:([A-Za-z_]\w*(?:\([^)]*\))?)|(\d+\.?\d*|\.\d+)|(<=|>=|<>|[-+*/%&|^!<>=])|([ \t]+)|('.*)|(""(?:[^""]|"""")*""?)|(,)|(;)|(\r\n?|\n))")
+        fd.Type = 9 : fd.Field = strLine.Substring(iPos - 1, 1)
+        For i As Integer = 1 To 9
+            If M.Groups(i).Success Then fd.Type = iTypes(i) : fd.Field = M.Value
+        Next
+        fd.Len = fd.Field.Length
+        Return fd
     End Function
 
     'Fills iATable (bAccel) or iDTable with the acceleration of each of the 256 steps of a ramp at

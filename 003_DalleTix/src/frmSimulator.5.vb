@@ -636,7 +636,7 @@ Partial Public Class frmSimulator
                                                         ' LMDXM_58. CLng rounds halves to even, so 2.5 gives
                                                         ' 511.5, stored as 512, on the first pair and
                                                         ' 2047.5, stored as 2048, on LMDXM_58.
-                                                        Case MAI_58, MDI_58 : iDInVal = CLng(CDbl(nudAnalogIn.Value) / 5 * 1023)
+                                                        Case MAI_58, MDI_58 : iDInVal = CLng(CDbl(nudIO5.Value) / 5 * 1023)
                                                         Case LMDXM_58 : iDInVal = CLng(CDbl(nudAnalogIn.Value) / 5 * 4095)
                                                     End Select
                                                     CTLe(iSimActDoc).strReadSet_Var(False, TempVar, Format(iDInVal))
@@ -1032,7 +1032,7 @@ Partial Public Class frmSimulator
                                                     If (GetValResult.Value <= 127) Then 'Test for illegal value
                                                         bFound2 = False
                                                         With CTLe(iSimActDoc)
-                                                            For iPtr = 1 To 7 'Checks for Defined Trips
+                                                            For iPtr = 0 To 6 'Checks for Defined Trips
                                                                 If (GetValResult.Value And (2 ^ iPtr)) <> 0 Then
                                                                     fTemp = 2 ^ iPtr
                                                                     Select Case fTemp

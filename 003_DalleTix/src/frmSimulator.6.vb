@@ -508,7 +508,7 @@ Partial Public Class frmSimulator
 
     Private Sub Stop_Simulator()
         With CTLe(iSimActDoc)
-            NT(iActiveCom).CTLt.iInputMode = 1
+            If NT(iActiveCom) IsNot Nothing Then NT(iActiveCom).CTLt.iInputMode = 1
             ' The timers stop before DoEvents so no further ticks run the program or motion while
             ' pending messages are processed.
             RunPgmTmr.Stop()
@@ -686,7 +686,7 @@ Partial Public Class frmSimulator
                 tsbtnErrorLog.Enabled = True
             End If
         Else
-            NT(iActiveCom).CTLt.iInputMode = 1
+            If NT(iActiveCom) IsNot Nothing Then NT(iActiveCom).CTLt.iInputMode = 1
             pnlPgmDisplay.Visible = False
             tsbtnErrorLog.Enabled = False
             tsbtnStackViewer.Enabled = False
@@ -718,8 +718,8 @@ Partial Public Class frmSimulator
                 lPosDist = lPosDist
                 sngNewPos = sngCurPos + lPosDist
             Else
-                lPosDist = lPosDist - sngCurPos
                 sngNewPos = lPosDist
+                lPosDist = lPosDist - sngCurPos
             End If
 
             ' A zero distance counts as HI but then fails the position compare below, so no move

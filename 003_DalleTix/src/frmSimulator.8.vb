@@ -351,9 +351,8 @@ Partial Public Class frmSimulator
 
                 txtErrorMsg.ForeColor = System.Drawing.Color.Red
                 txtErrorMsg.Text = Format(.ErLog(.iErCt).ErrLine, "00000") & ": " & "[" & .ErLog(.iErCt).Er.ToString() & "] - " & .ErLog(.iErCt).ErrMsg
-                ' InStr looks for strCurLine inside the literal "Error:". The jump happens only
-                ' when oe is not part of that text. An empty oe returns 1 and skips the jump.
-                If InStr("Error:", strCurLine) = 0 Then
+                ' The jump happens only when oe holds a line: unset it is 0.
+                If Val(strCurLine) > 0 Then
                     If iPushPopStack(True, False, True) = 0 Then .iPgmCurLine = CInt(Val(strCurLine))
                 End If
             End If

@@ -164,7 +164,7 @@ Partial Public Class frmSimulator
 
         Dim strVar As String
         Dim strVal As Integer
-        strVar = Mid(sender.text, 1, 2)
+        strVar = Mid(sender.text, 1, InStr(sender.text, ":") - 1)
         With IOS(iLine)
             ' Returns before any variable or INPL/INPE entry is touched when the point's type is
             ' above 15.
@@ -632,7 +632,7 @@ Partial Public Class frmSimulator
                         MDMsgBox("Variable Not Defined", MsgBoxStyle.Exclamation, "Watch List Error", False, "")        'variable not defined
                         e.CancelEdit = True
                     Else                                                            'yes, so go on
-                        Doc_Win(iSimActDoc).WatchList(iListNum).Name = strVarName
+                        Doc_Win(iSimActDoc).WatchList(iListNum + 1).Name = strVarName
                         ' Renaming also writes the row's value column into the newly named
                         ' variable.
                         .strReadSet_Var(False, strVarName, lvWatchList.Items(iListNum).SubItems(1).Text, False, "", "")

@@ -13,8 +13,8 @@ Public Class userctlEditor
     Friend GlobalUV(0), LocalUV(0), ProgUV(0) As USER_VAR
     Friend iGlobalUV_Ct, iLocalUV_Ct, iProgUV_Ct As Integer
 
-    'Simulator state (finished with the simulator)
-    Friend bPgmRunning, bPgmStepping, bPgmHeld, bPgmPaused, bPgmStopped As Boolean
+    'Simulator state: a program not run is stopped; BP(i) is the breakpoint of line i + 1
+    Friend bPgmRunning, bPgmStepping, bPgmHeld, bPgmPaused As Boolean, bPgmStopped As Boolean = True
     Friend iPgmCurLine, iHighlightedLine, iStackPtr, iErCt As Integer
     Friend iStackMax As Integer = 32
     Friend iStack(32) As Integer
@@ -23,9 +23,9 @@ Public Class userctlEditor
     Friend ErLog(0) As ERROR_LOG
     Friend DVFs(0) As MCode_VAR
     Friend TYPs(32) As String
-    Friend WithEvents toggleBP As New ToolStripMenuItem("Toggle Breakpoint")
-    Friend WithEvents clearBPs As New ToolStripMenuItem("Clear Breakpoints")
-    Friend WithEvents addwatch As New ToolStripMenuItem("Add Watch")
+    Friend WithEvents toggleBP As New ToolStripMenuItem("Toggle Breakpoint") With {.Name = "toggleBP", .Enabled = False}
+    Friend WithEvents clearBPs As New ToolStripMenuItem("Clear Breakpoints") With {.Name = "clearBPs", .Enabled = False}
+    Friend WithEvents addwatch As New ToolStripMenuItem("Add Watch") With {.Name = "addwatch", .Enabled = False}
 
     Public Sub New()
         Set_View(DOCView, EditorView)
@@ -129,18 +129,87 @@ Public Class userctlEditor
         Return New MCode_VAR
     End Function
 
-    'Simulator members, finished with the simulator
-    Friend Function ecReadSet_Error(ByVal strName As String, Optional ByVal strCode As String = "", Optional ByVal strNum As String = "") As ErrCode
-        Return New ErrCode With {.Code = "0", .Name = strName, .Description = ""}
+    'The error of the document's drive named strName (or numbered strCode; "0" is no error). Any
+    'other than "0" becomes the program's error ER, with the error flag EF set.
+    Friend Function ecReadSet_Error(ByVal strName As String, Optional ByVal strCode As String = "") As ErrCode
+        Dim ECs() As ErrCode = {IECs, IAECs, PECs, LMECs, AECs, MECs, MMECs, LECs}(Doc_Win(iDoc()).Device - 1)
+        Dim EC As ErrCode = ECs.FirstOrDefault(Function(E) If(strName.Length > 0, String.Compare(E.Name, strName, True) = 0, E.Code = strCode.Trim))
+        If EC.Code Is Nothing Then EC = New ErrCode With {.Code = Val(strCode).ToString, .Name = strName, .Description = "Unknown error"}
+        If EC.Code <> "0" Then strReadSet_Var(False, "er", EC.Code) : strReadSet_Var(False, "ef", "1")
+        Return EC
     End Function
+
+    'Marks (bOn) or unmarks program line iLine (1-based) as the line the simulator runs next; the
+    'caret is left at the line's start
     Friend Sub Highlight_Line(ByVal iLine As Integer, ByVal bOn As Boolean)
+        If bOn And iHighlightedLine > 0 And iHighlightedLine <> iLine Then Highlight_Line(iHighlightedLine, False)
+        If bOn Then
+            iHighlightedLine = iLine
+        ElseIf iLine = iHighlightedLine Then
+            iHighlightedLine = 0
+        End If
+        Colour_Line(iLine - 1)
     End Sub
+
+    'Gives line i (0-based) the background of the simulator's next line, of a breakpoint, or none
+    Private Sub Colour_Line(ByVal i As Integer)
+        If i < 0 OrElse i >= rtbEditor.Lines.Length Then Exit Sub
+        Dim iStart As Integer = rtbEditor.GetFirstCharIndexFromLine(i)
+        rtbEditor.Select(iStart, rtbEditor.Lines(i).Length)
+        rtbEditor.SelectionBackColor = If(i + 1 = iHighlightedLine, Color.Yellow, If(i <= UBound(BP) AndAlso BP(i) IsNot Nothing AndAlso BP(i).State = BPSTATE.BP_ACTIVE, Color.LightCoral, DOCView.BColor))
+        rtbEditor.Select(iStart, 0)
+    End Sub
+
+    'Takes the breakpoints' marks off as the simulator closes; they are kept, inactive, until it opens
+    'again
     Friend Sub Clear_BrkPts()
+        For i As Integer = 0 To UBound(BP)
+            If BP(i) IsNot Nothing AndAlso BP(i).State = BPSTATE.BP_ACTIVE Then BP(i).State = BPSTATE.BP_INACTIVE : Colour_Line(i)
+        Next
     End Sub
-    Friend Sub Display_BP(ByVal iLine As Integer)
+
+    'Shows breakpoint i (of line i + 1); as the simulator opens (bLdUnld_BPs) a kept one is active again
+    Friend Sub Display_BP(ByVal i As Integer)
+        If bLdUnld_BPs Then BP(i).State = BPSTATE.BP_ACTIVE
+        Colour_Line(i)
     End Sub
-    Friend Sub DisplayCurLineCol()
+
+    'Shows the caret's line and column in the main window's status bar
+    Friend Sub DisplayCurLineCol() Handles rtbEditor.SelectionChanged
+        Dim iLine As Integer = rtbEditor.GetLineFromCharIndex(rtbEditor.SelectionStart)
+        frmDalleTix.sblLine_Column.Text = "Line: " & (iLine + 1) & "  Col: " & (rtbEditor.SelectionStart - rtbEditor.GetFirstCharIndexFromLine(iLine) + 1)
     End Sub
+
+    'Sets or clears a breakpoint on the caret's line
     Friend Sub ToggleBrkPt()
+        Dim iSel As Integer = rtbEditor.SelectionStart
+        Dim i As Integer = rtbEditor.GetLineFromCharIndex(iSel)
+        If i > UBound(BP) Then ReDim Preserve BP(i)
+        If BP(i) Is Nothing Then BP(i) = New BRKPT
+        BP(i).State = If(BP(i).State = BPSTATE.BP_ACTIVE, BPSTATE.BP_NONE, BPSTATE.BP_ACTIVE)
+        Display_BP(i)
+        rtbEditor.Select(iSel, 0)
+    End Sub
+
+    Private Sub toggleBP_Click(ByVal sender As Object, ByVal e As EventArgs) Handles toggleBP.Click
+        ToggleBrkPt()
+    End Sub
+
+    Private Sub clearBPs_Click(ByVal sender As Object, ByVal e As EventArgs) Handles clearBPs.Click
+        Clear_BrkPts()
+        ReDim BP(0)
+    End Sub
+
+    Private Sub addwatch_Click(ByVal sender As Object, ByVal e As EventArgs) Handles addwatch.Click
+        frmSimulator.AddToWatchArray(rtbEditor.SelectedText)
+    End Sub
+
+    'The simulator's items of this editor join the shared context menu as it opens
+    Private Sub rtbEditor_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles rtbEditor.MouseDown
+        If e.Button <> MouseButtons.Right Then Exit Sub
+        For Each Item As ToolStripItem In {toggleBP, clearBPs, addwatch}
+            frmDalleTix.mnuGeneral.Items.RemoveByKey(Item.Name)
+            frmDalleTix.mnuGeneral.Items.Add(Item)
+        Next
     End Sub
 End Class
