@@ -784,6 +784,7 @@ L0:
         If mnuSimulator.Checked = False Then
             If ActiveWindow.Type = EDITOR Then
                 OpenWhatType = Doc_Win(ActiveWindow.Pointer).Device
+                frmSimulator.MdiParent = Me         'before Show: Mono cannot move a shown window into the MDI client
                 Select Case (OpenWhatType)
                     Case 1, 2
                         frmSimulator.Show()

@@ -90,7 +90,7 @@ Partial Public Class frmSimulator
                 Else
                     CTLe(iSimActDoc).strREADSET_VAR(0, strInputVar, 0, 1)
                 End If
-                strInputVar = ""
+                strInputVar = "" : strInputResponse = ""
             ElseIf IsNumeric(e.KeyChar) Then
                 strInputResponse = strInputResponse & e.KeyChar
             ElseIf e.KeyChar = "." Or e.KeyChar = "-" Then

@@ -11,6 +11,7 @@ Public Class frmStackViewer
         Text = "Stack Viewer"
         ShowInTaskbar = False : MaximizeBox = False : MinimizeBox = False
         ClientSize = New Size(170, 220)
+        MdiParent = frmDalleTix
         lvStackViewer.SmallImageList.Images.Add(New Bitmap(16, 16))     'the current level's marker: a blank placeholder
         lvStackViewer.Columns.Add("", 22)
         lvStackViewer.Columns.Add("Line", 60)
@@ -22,7 +23,6 @@ Public Class frmStackViewer
     'Opens beside the simulator, showing its stack as it is
     Private Sub frmStackViewer_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         bStackViewer = True
-        MdiParent = frmDalleTix
         StartPosition = FormStartPosition.Manual
         Location = New Point(Math.Max(0, frmSimulator.Left - Width), frmSimulator.Top)
         frmSimulator.Refresh_StackViewer()

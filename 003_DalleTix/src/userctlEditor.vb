@@ -22,7 +22,9 @@ Public Class userctlEditor
     Friend BP(0) As BRKPT
     Friend ErLog(0) As ERROR_LOG
     Friend DVFs(0) As MCode_VAR
-    Friend TYPs(32) As String
+    'I/O type names by type code (IS, OS, S1-S12): inputs below 16, outputs from 16
+    Friend TYPs() As String = ("USER INPUT,HOME,LIMIT PLUS,LIMIT MINUS,GO,STOP,PAUSE,JOG PLUS,JOG MINUS,ANALOG V,ANALOG mA,RESET,,,,," & _
+                               "USER OUTPUT,MOVING,ERROR,STALL,VCHG,LR,,MVGPOS,ASACTV,MUACTV,,,,,,,").Split(","c)
     Friend WithEvents toggleBP As New ToolStripMenuItem("Toggle Breakpoint") With {.Name = "toggleBP", .Enabled = False}
     Friend WithEvents clearBPs As New ToolStripMenuItem("Clear Breakpoints") With {.Name = "clearBPs", .Enabled = False}
     Friend WithEvents addwatch As New ToolStripMenuItem("Add Watch") With {.Name = "addwatch", .Enabled = False}
