@@ -207,6 +207,28 @@ Public Class userctlEditor
         frmDalleTix.sblLine_Column.Text = "Line: " & (iLine + 1) & "  Col: " & (rtbEditor.SelectionStart - rtbEditor.GetFirstCharIndexFromLine(iLine) + 1)
     End Sub
 
+    'The labels follow the text as it is typed or edited: once a change is complete, ProgUV holds each
+    'LB line's label (upper case), its line number and its comment
+    Private bLabelsPending As Boolean
+    Private Sub rtbEditor_LabelsChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rtbEditor.TextChanged
+        If bLabelsPending Or Not IsHandleCreated Then Exit Sub
+        bLabelsPending = True
+        BeginInvoke(New MethodInvoker(AddressOf Fill_ProgUV))
+    End Sub
+
+    Private Sub Fill_ProgUV()
+        bLabelsPending = False
+        ReDim ProgUV(0) : iProgUV_Ct = 0
+        Dim strLines() As String = rtbEditor.Lines
+        For i As Integer = 0 To UBound(strLines)
+            Dim M As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(strLines(i), "^\s*LB\s+(\w+)\s*(?:'\s*(.*?))?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+            If Not M.Success Then Continue For
+            iProgUV_Ct += 1
+            ReDim Preserve ProgUV(iProgUV_Ct)
+            ProgUV(iProgUV_Ct) = New USER_VAR(M.Groups(1).Value.ToUpper, (i + 1).ToString, M.Groups(2).Value)
+        Next
+    End Sub
+
     'Sets or clears a breakpoint on the caret's line
     Friend Sub ToggleBrkPt()
         Dim iSel As Integer = rtbEditor.SelectionStart

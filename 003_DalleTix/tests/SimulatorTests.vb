@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.IO
 Imports System.Windows.Forms
 Imports Xunit
@@ -16,7 +17,7 @@ Public Class SimulatorTests
 
     Public Sub New()
         Directory.CreateDirectory(dir)
-        bDisposing = False : iActiveDoc = 0 : iSimActDoc = 0     'as in a fresh process
+        bDisposing = False : iActiveDoc = 0 : iSimActDoc = 0 : ActiveWindow = New ACTIVEWIN      'as in a fresh process
         watcher.Start()
     End Sub
 
@@ -54,6 +55,100 @@ Public Class SimulatorTests
         F = MyProject.Forms.frmDalleTix
         F.Show()
         Application.DoEvents()
+    End Sub
+
+    'Opens View > Simulator (on the active program) and picks the start label
+    Private Sub Open(Optional iLabel As Integer = 0)
+        Application.DoEvents()
+        F.mnuSimulator.PerformClick()
+        S = MyProject.Forms.frmSimulator
+        S.tscboSelectProgram.SelectedIndex = iLabel
+    End Sub
+
+    'Pumps the program's messages until bDone holds (at most 60 s)
+    Private Sub WaitFor(bDone As Func(Of Boolean))
+        Dim t As Date = Now.AddSeconds(60)
+        Do Until bDone() OrElse Now > t
+            Application.DoEvents() : Threading.Thread.Sleep(5)
+        Loop
+        Assert.True(bDone(), "timed out")
+    End Sub
+
+    'Raises a control's On<Event> as the mouse or the keyboard would
+    Private Shared Sub Raise(target As Object, strOn As String, e As EventArgs)
+        target.GetType().GetMethod(strOn, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
+    End Sub
+
+    'Types into the simulator's console
+    Private Sub Keys(strText As String)
+        For Each c As Char In strText
+            Raise(S.txtPrintConsole, "OnKeyPress", New KeyPressEventArgs(c))
+        Next
+    End Sub
+
+    'The editor's background on line i (from 1)
+    Private Function LineBack(i As Integer) As Color
+        With CTLe(1).rtbEditor
+            .Select(.GetFirstCharIndexFromLine(i - 1), 1)
+            Return .SelectionBackColor
+        End With
+    End Function
+
+    <Fact>
+    Public Sub OpensBesideTheEditorListsTheLabelsAndDoneClearsItsMarks()
+        Start("none")
+        F.mnuSimulator.PerformClick()
+        Assert.Equal({"Active window is not an Editor"}, msgs)
+        Assert.False(F.mnuSimulator.Checked)
+        F.Close()
+        Start("j1.ixt", "LB START ' begin", "VA N = 1", "LB AGAIN", "IC N", "E", "")
+        CTLe(1).rtbEditor.Select(CTLe(1).rtbEditor.TextLength, 0)
+        CTLe(1).rtbEditor.SelectedText = "LB TYPED" & vbLf       'labels follow the text as it is typed
+        Open()
+        Assert.True(F.mnuSimulator.Checked)
+        Assert.Equal(NE(1).Right, S.Left)
+        Assert.Equal(NE(1).Top, S.Top)
+        Assert.Equal({"start at label...", "START begin", "AGAIN", "TYPED"}, S.tscboSelectProgram.Items.Cast(Of String))
+        S.tscboSelectProgram.SelectedIndex = 2
+        Assert.Equal(Color.Yellow.ToArgb, LineBack(3).ToArgb)
+        CTLe(1).rtbEditor.Select(CTLe(1).rtbEditor.GetFirstCharIndexFromLine(3), 0)
+        Raise(CTLe(1).rtbEditor, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 1, 1, 0))
+        Assert.True(CTLe(1).toggleBP.Enabled)
+        F.mnuGeneral.Items("toggleBP").PerformClick()               'from the editor's right-click menu
+        Assert.Equal(Color.LightCoral.ToArgb, LineBack(4).ToArgb)
+        S.btnDone.PerformClick()
+        Assert.True(S.IsDisposed)
+        Assert.False(F.mnuSimulator.Checked)
+        Assert.False(CTLe(1).toggleBP.Enabled)
+        Assert.Equal(Color.White.ToArgb, LineBack(3).ToArgb)
+        Assert.Equal(Color.White.ToArgb, LineBack(4).ToArgb)
+        Open()                                                      'its breakpoints come back with it
+        Assert.Equal(Color.LightCoral.ToArgb, LineBack(4).ToArgb)
+    End Sub
+
+    <Fact>
+    Public Sub RunExecutesTheProgramFromTheChosenLabelAndTheConsoleAnswersAndCommands()
+        Start("j2.ixt", "' counts, calls and prints", "LB START", "VA N = 0", "VA X = 0", "VA R = SQ 16 + 1", "OE ERRH", "LB LOOP", "IC N",
+              "BR LOOP, N < 3", "CL SHOW", "VA Q = 7 / 0", "PR ""N="", N, "" R="", R", "IV X", "H 1500", "PR ""X="", X", "E", "PR ""not run""",
+              "LB SHOW", "PR ""N is "";", "PR N", "RT", "LB ERRH", "PR ""error "", ER", "RT", "")
+        Open(1)
+        S.tsbtnRun.PerformClick()
+        WaitFor(Function() bInputPending)
+        Keys("42" & vbCr)
+        WaitFor(Function() CTLe(1).bPgmStopped)
+        Assert.Equal("N is 3" & vbCrLf & "error 2" & vbCrLf & "N=3 R=5" & vbCrLf & "X=42" & vbCrLf, S.txtPrintConsole.Text)
+        Keys("X = X + R" & vbCr & "PR ""X="", X" & vbCr)              'immediate commands
+        Assert.EndsWith("X=47" & vbCrLf, S.txtPrintConsole.Text)
+        S.tsbtnRun.PerformClick()
+        S.tsbtnPause.PerformClick()
+        Dim iLine As Integer = CTLe(1).iPgmCurLine
+        Threading.Thread.Sleep(300) : Application.DoEvents()
+        Assert.Equal(iLine, CTLe(1).iPgmCurLine)
+        S.tsbtnStepInto.PerformClick()
+        Assert.Equal(iLine + 1, CTLe(1).iPgmCurLine)
+        S.tsbtnStop.PerformClick()
+        Assert.True(CTLe(1).bPgmStopped)
+        Assert.False(CTLe(1).bPgmRunning)
     End Sub
 
     <Fact>
