@@ -152,6 +152,26 @@ Public Class SimulatorTests
     End Sub
 
     <Fact>
+    Public Sub MovesArePlayedIntoPositionVelocityAndTheGraphOfEachType()
+        Start("j2m.ixt", "LB GO", "MR 1500", "H", "MA 1000", "H", "E", "LB SLEW", "SL 20000", "LB RAMP", "BR RAMP, VC", "SL 0", "H", "E", "LB THERE", "MA 1000", "H", "E", "")
+        Open()
+        Dim Pts = Function(i As Integer) S.Chart1.Series.Cast(Of DataVisualization.Charting.Series).SelectMany(Function(Sr) Sr.Points).Select(Function(P) If(i = 0, P.XValue, P.YValues(0))).ToList
+        Dim dMax() As Double = {0, 1500, 20000, 1000}           'the graph's largest X (position), Y (velocity), Y (position)
+        For iGraph As Integer = 1 To 3                          'velocity against position, against time, position against time
+            S.cboGraphType.SelectedIndex = iGraph
+            Assert.True(S.pnlGraph.Visible)
+            S.tscboSelectProgram.SelectedIndex = {0, 1, 2, 4}(iGraph)
+            S.tsbtnRun.PerformClick()
+            WaitFor(Function() CTLe(1).bPgmStopped)
+            Assert.Equal(dMax(iGraph), Pts(If(iGraph = 1, 0, 1)).Max)
+            Assert.Equal("0", S.txtVelocity.Text)
+            If iGraph <> 2 Then Assert.Equal("1000", CTLe(1).strReadSet_Var(True, "p")) 'an absolute move goes to its target
+        Next
+        Assert.Equal(1000.0, Pts(1).Last)
+        Assert.Equal("1000", S.txtPosition.Text)
+    End Sub
+
+    <Fact>
     Public Sub ErrorListShowsTheCodesOfEachDriveType()
         Start("e.mxt", "E")
         F.mnuErrList.PerformClick()
