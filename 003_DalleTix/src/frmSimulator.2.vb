@@ -61,7 +61,7 @@ Partial Public Class frmSimulator
         End If
 
         'Set focus to the terminal
-        If Not IsNothing(NE(iSimActDoc)) Then
+        If Not bDisposing AndAlso Not IsNothing(NE(iSimActDoc)) Then     'not while the program quits: the editor has gone
             NE(iSimActDoc).Focus()
         End If
     End Sub

@@ -660,7 +660,7 @@ Partial Public Class frmSimulator
                     ' The edit runs as an assignment, e.g. name X and value 10 give "X=10"; the
                     ' watch list is refreshed only after that line has run.
                     strProgramLine = wWatchEdit.Name & "=" & wWatchEdit.Value
-                    Process_Program_Line(True)
+                    bImmediateModeCmd = True : Process_Program_Line(True)   'run once, as a console command: the program stays on its line
                     UpdateWatchList()
                 End If
 

@@ -172,6 +172,82 @@ Public Class SimulatorTests
     End Sub
 
     <Fact>
+    Public Sub InputsOutputsTripsAndHomingFollowTheBoxes()
+        Start("j2io.ixt", "LB START", "IS = 2, 0, 1", "O1 = 1", "TI = 2, ITRIP", "TE = 1", "LB WAIT", "BR WAIT", "LB ITRIP",
+              "PR ""I2="", I2, "" IN="", IN, "" I5="", I5", "TT = 100, TTRIP", "TE = 8", "H 1000", "E", "LB TTRIP", "PR ""time""", "RT",
+              "LB HOME", "IS = 1, 1, 1", "HM 1", "LB HOMING", "BR HOMING", "")
+        Open(1)
+        S.tsbtnRun.PerformClick()
+        WaitFor(Function() CTLe(1).iPgmCurLine = 7)
+        Assert.Equal(CheckState.Indeterminate, S.ckbO1.CheckState)     'an output that is on
+        Assert.Equal("I2: USER INPUT, High", S.ckbI2.Text)
+        S.nudAnalogIn.Value = 2.5D                              'volts: counts of 4095 at 5 V
+        Raise(S.ckbI2, "OnClick", EventArgs.Empty)                                  'the input trip
+        WaitFor(Function() CTLe(1).bPgmStopped)
+        Assert.Equal("I2=1 IN=2 I5=2048" & vbCrLf & "time" & vbCrLf, S.txtPrintConsole.Text)
+        S.tscboSelectProgram.SelectedIndex = 5
+        S.tsbtnRun.PerformClick()
+        WaitFor(Function() iHoming_Status = 1 AndAlso lCurVel < 0) 'towards the home switch at VM
+        Raise(S.ckbI1, "OnClick", EventArgs.Empty)                                  'found: back at VI
+        Assert.Equal(2, iHoming_Status)
+        WaitFor(Function() lCurVel > 0)
+        Raise(S.ckbI1, "OnClick", EventArgs.Empty)                                  'left again: home
+        Assert.Equal(0, iHoming_Status)
+        Assert.Equal("0", CTLe(1).strReadSet_Var(True, "v"))
+        S.tsbtnStop.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub BreakpointsWatchesStackAndErrorLogFollowTheRun()
+        Start("j3.ixt", "LB START", "VA N = 0", "CL SUB", "N = N + 1", "E", "LB SUB", "IC N", "Q = 1", "RT", "")
+        Open(1)
+        Dim Ed As RTBExVB.RichTextBoxEx = CTLe(1).rtbEditor
+        Ed.Select(Ed.GetFirstCharIndexFromLine(6), 0)
+        S.tsbtnBP.PerformClick()
+        S.tsbtnRun.PerformClick()
+        WaitFor(Function() CTLe(1).bPgmPaused)
+        Assert.Equal(7, CTLe(1).iPgmCurLine)                    'stopped before the breakpoint's line
+        Ed.Select(Ed.GetFirstCharIndexFromLine(1) + 3, 1)
+        S.tsbtnAddWatch.PerformClick()                          'the selected name
+        strAnswer = "I1"
+        S.addwatch.PerformClick()                               'a name picked in frmAddWatch
+        Dim Watches = Function() S.lvWatchList.Items.Cast(Of ListViewItem).Select(Function(I) I.Text & "=" & I.SubItems(1).Text)
+        Assert.Equal({"N=0", "I1=0"}, Watches())
+        S.tsbtnStackViewer.PerformClick()
+        Assert.Equal({"3/0", "0/1"}, MyProject.Forms.frmStackViewer.lvStackViewer.Items.Cast(Of ListViewItem).Select(Function(I) I.SubItems(1).Text & "/" & I.SubItems(2).Text))
+        S.lvWatchList.Items(0).Selected = True
+        strAnswer = "5"
+        Raise(S.lvWatchList, "OnDoubleClick", EventArgs.Empty)  'frmWatchEdit: the value goes into the program
+        Assert.Equal("5", CTLe(1).strReadSet_Var(True, "N"))
+        S.lvWatchList.Items(0).Selected = False : S.lvWatchList.Items(1).Selected = True
+        Raise(S.lvWatchList, "OnAfterLabelEdit", New LabelEditEventArgs(1, "I2"))  'renamed in the list
+        S.lvWatchList.Items(1).Text = "I2"
+        Assert.Equal({"N", "I2"}, Doc_Win(1).WatchList.Skip(1).Select(Function(W) W.Name))
+        S.delwatch.PerformClick()
+        S.tsbtnRun.PerformClick()
+        WaitFor(Function() CTLe(1).bPgmStopped)
+        Assert.Equal({"N=7"}, Watches())
+        S.tsbtnErrorLog.PerformClick()
+        Assert.Equal("00008: [1] - Unknown Label or User Variable" & vbCrLf, S.txtPrintConsole.Text)
+        Assert.True(S.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub AProgramsErrorsAreShownLoggedAndSetER()
+        Start("j4.ixt", "LB START", "Q = 5", "V = 5", "= 5", "TE = 1", "ER = 99", "ER = 0", "E", "")
+        Open(1)
+        S.tsbtnStepInto.PerformClick()
+        For Each strMsg As String In {"", "00002: [1] - Unknown Label or User Variable", "00003: [3] - Variable or Flag is Read Only",
+                                      "00004: [1] - Unknown Label or User Variable", "00005: [2] - Trip Not Defined", "00006: [99] - Unknown error", ""}
+            S.tsbtnStepInto.PerformClick()
+            Assert.Equal(strMsg, S.txtErrorMsg.Text)
+        Next
+        Assert.Equal(Color.Black, S.txtErrorMsg.ForeColor)      'ER = 0 clears the error
+        Assert.Equal({"0", "0"}, {CTLe(1).strReadSet_Var(True, "er"), CTLe(1).strReadSet_Var(True, "ef")})
+        Assert.Equal({1, 3, 1, 2, 99, 0}, CTLe(1).ErLog.Skip(1).Select(Function(L) L.Er))     'the log, ER = 0 too
+    End Sub
+
+    <Fact>
     Public Sub ErrorListShowsTheCodesOfEachDriveType()
         Start("e.mxt", "E")
         F.mnuErrList.PerformClick()
