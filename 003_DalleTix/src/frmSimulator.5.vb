@@ -309,7 +309,7 @@ Partial Public Class frmSimulator
                                                                     SrcStr = Mid(fdFoundField.Field, iSrcLen, 1)
                                                                     If SrcStr = Chr(34) Then
                                                                         If Mid(fdFoundField.Field, iSrcLen + 1, 1) = Chr(34) Then
-                                                                            sPrtData = sPrtData & SrcStr : iSrcLen = iSrcLen + 1
+                                                                            iSrcLen = iSrcLen + 1
                                                                         Else
                                                                             SrcStr = ""
                                                                         End If

@@ -248,6 +248,19 @@ Public Class SimulatorTests
     End Sub
 
     <Fact>
+    Public Sub ConsoleLinesAreReadFieldByFieldAndEvaluatedLeftToRight()
+        Start("r.ixt", "E", "")
+        Open()
+        Keys("VA N = 2 + 3 * 4 - 6 / 2" & vbCr)                  'no precedence: ((2 + 3) * 4 - 6) / 2
+        Keys("VA I = 1" & vbCr & "VA A(3) = 5" & vbCr)          'A0, A1 and A2
+        Keys("A(I) = 7 & 3 | 8 ^ 1 ! 8 ' bits" & vbCr)         'A(I) names A1; a comment ends the line
+        Keys("F1 = 3.14159" & vbCr)
+        S.txtPrintConsole.Clear()
+        Keys("PR ""say """"hi"""" "", N, "" "", A1, "" "", A2;" & vbCr & "PR F1" & vbCr)
+        Assert.Equal(vbCrLf & "say ""hi"" 7 2 5" & vbCrLf & "  3.141590" & vbCrLf, S.txtPrintConsole.Text)
+    End Sub
+
+    <Fact>
     Public Sub ErrorListShowsTheCodesOfEachDriveType()
         Start("e.mxt", "E")
         F.mnuErrList.PerformClick()
