@@ -178,12 +178,15 @@ Public Class userctlEditor
         Colour_Line(iLine - 1)
     End Sub
 
-    'Gives line i (0-based) the background of the simulator's next line, of a breakpoint, or none
+    'Marks line i (0-based) as the simulator's next line (yellow, bold), as a breakpoint (red,
+    'underlined), or not; Mono's text box draws no background colours, only the styles
     Private Sub Colour_Line(ByVal i As Integer)
         If i < 0 OrElse i >= rtbEditor.Lines.Length Then Exit Sub
         Dim iStart As Integer = rtbEditor.GetFirstCharIndexFromLine(i)
+        Dim bBP As Boolean = i <= UBound(BP) AndAlso BP(i) IsNot Nothing AndAlso BP(i).State = BPSTATE.BP_ACTIVE
         rtbEditor.Select(iStart, rtbEditor.Lines(i).Length)
-        rtbEditor.SelectionBackColor = If(i + 1 = iHighlightedLine, Color.Yellow, If(i <= UBound(BP) AndAlso BP(i) IsNot Nothing AndAlso BP(i).State = BPSTATE.BP_ACTIVE, Color.LightCoral, DOCView.BColor))
+        rtbEditor.SelectionBackColor = If(i + 1 = iHighlightedLine, Color.Yellow, If(bBP, Color.LightCoral, DOCView.BColor))
+        rtbEditor.SelectionFont = New Font(rtbEditor.Font, If(i + 1 = iHighlightedLine, FontStyle.Bold, FontStyle.Regular) Or If(bBP, FontStyle.Underline, FontStyle.Regular))
         rtbEditor.Select(iStart, 0)
     End Sub
 

@@ -86,11 +86,12 @@ Public Class SimulatorTests
         Next
     End Sub
 
-    'The editor's background on line i (from 1)
-    Private Function LineBack(i As Integer) As Color
+    'The editor's marks on line i (from 1): its background and, as Mono draws no background, its style
+    Private Function Marks(i As Integer) As String
         With CTLe(1).rtbEditor
             .Select(.GetFirstCharIndexFromLine(i - 1), 1)
-            Return .SelectionBackColor
+            Dim iBack As Integer = .SelectionBackColor.ToArgb
+            Return {Color.White, Color.Yellow, Color.LightCoral}.First(Function(C) C.ToArgb = iBack).Name & " " & .SelectionFont.Style.ToString
         End With
     End Function
 
@@ -110,20 +111,20 @@ Public Class SimulatorTests
         Assert.Equal(NE(1).Top, S.Top)
         Assert.Equal({"start at label...", "START begin", "AGAIN", "TYPED"}, S.tscboSelectProgram.Items.Cast(Of String))
         S.tscboSelectProgram.SelectedIndex = 2
-        Assert.Equal(Color.Yellow.ToArgb, LineBack(3).ToArgb)
+        Assert.Equal("Yellow Bold", Marks(3))
         CTLe(1).rtbEditor.Select(CTLe(1).rtbEditor.GetFirstCharIndexFromLine(3), 0)
         Raise(CTLe(1).rtbEditor, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 1, 1, 0))
         Assert.True(CTLe(1).toggleBP.Enabled)
         F.mnuGeneral.Items("toggleBP").PerformClick()               'from the editor's right-click menu
-        Assert.Equal(Color.LightCoral.ToArgb, LineBack(4).ToArgb)
+        Assert.Equal("LightCoral Underline", Marks(4))
         S.btnDone.PerformClick()
         Assert.True(S.IsDisposed)
         Assert.False(F.mnuSimulator.Checked)
         Assert.False(CTLe(1).toggleBP.Enabled)
-        Assert.Equal(Color.White.ToArgb, LineBack(3).ToArgb)
-        Assert.Equal(Color.White.ToArgb, LineBack(4).ToArgb)
+        Assert.Equal({"White Regular", "White Regular"}, {Marks(3), Marks(4)})
+        Assert.Equal("j1.ixt *", NE(1).Text)                    'changed by the typed line only
         Open()                                                      'its breakpoints come back with it
-        Assert.Equal(Color.LightCoral.ToArgb, LineBack(4).ToArgb)
+        Assert.Equal("LightCoral Underline", Marks(4))
     End Sub
 
     <Fact>
