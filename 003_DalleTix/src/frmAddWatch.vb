@@ -54,7 +54,7 @@ Public Class frmAddWatch
     Private Sub rbtnVar_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtnVar.CheckedChanged
         iAddWatch = 3
         cboVariable.Sorted = False
-        FillVars(cboVariable, Doc_Win(iActiveDoc).Device)
+        FillVars(cboVariable, Doc_Win(iSimActDoc).Device)
         cboVariable.SelectedIndex = 0
     End Sub
 
