@@ -262,6 +262,20 @@ Public Class SimulatorTests
     End Sub
 
     <Fact>
+    Public Sub MdiInputsAreNamedByTheirNumberAndItsAnalogBoxCountsTo1023()
+        Start("io.mxt", "E", "")
+        Open()
+        Raise(S.ckbIO10, "OnClick", EventArgs.Empty)
+        Assert.Equal({"1", "0", "32"}, {"I10", "I1", "IN"}.Select(Function(V) CTLe(1).strReadSet_Var(True, V)))
+        S.nudIO5.Value = 2.5D
+        S.AddToWatchArray("I5")
+        S.lvWatchList.Items(0).Selected = True
+        strAnswer = "0"
+        Raise(S.lvWatchList, "OnDoubleClick", EventArgs.Empty)  '"I5=0" reads the analog box
+        Assert.Equal("512", CTLe(1).strReadSet_Var(True, "I5"))
+    End Sub
+
+    <Fact>
     Public Sub ErrorListShowsTheCodesOfEachDriveType()
         Start("e.mxt", "E")
         F.mnuErrList.PerformClick()
