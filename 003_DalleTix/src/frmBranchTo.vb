@@ -1,4 +1,7 @@
-'Assistant dialog shell, finished in its own issue
+'Branch To: BR to a label of the program
 Public Class frmBranchTo
-    Inherits Form
+    Inherits frmBranchCall
+    Public Sub New()
+        MyBase.New("Branch To", "BR", False)
+    End Sub
 End Class

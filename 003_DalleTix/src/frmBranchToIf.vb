@@ -1,4 +1,7 @@
-'Assistant dialog shell, finished in its own issue
+'Branch If: BR to a label of the program when a condition holds
 Public Class frmBranchToIf
-    Inherits Form
+    Inherits frmBranchCall
+    Public Sub New()
+        MyBase.New("Branch If", "BR", True)
+    End Sub
 End Class
