@@ -92,20 +92,22 @@ Public MustInherit Class frmAssistantDialog
         Return IsNumeric(strName) OrElse bVariable(strName, False)
     End Function
 
-    'Lists the program's labels (bLabels), or the variables to read or set: user variables, then the drive's
-    Protected Shared Sub FillNames(ByVal cbo As ComboBox, ByVal bLabels As Boolean, ByVal bWrite As Boolean)
-        cbo.Items.Clear()
+    'Lists in each box the program's labels (bLabels), or the variables to read or set: user variables,
+    'then the drive's
+    Protected Shared Sub FillNames(ByVal bLabels As Boolean, ByVal bWrite As Boolean, ByVal ParamArray cbos() As ComboBox)
+        Dim Names As New List(Of String)
         If AssistantTypes.WinTyp <> 2 Then
             With CTLe(iActiveDoc)
-                For Each UV As USER_VAR In If(bLabels, .ProgUV.Skip(1), .GlobalUV.Skip(1).Concat(.LocalUV.Skip(1)))
-                    cbo.Items.Add(UV.UV_Name)
-                Next
+                Names.AddRange(If(bLabels, .ProgUV.Skip(1), .GlobalUV.Skip(1).Concat(.LocalUV.Skip(1))).Select(Function(UV) UV.UV_Name))
             End With
         End If
-        If bLabels Then Exit Sub
-        For Each strW As String In strDrvWords(AssistantTypes.DrvTyp)
+        For Each strW As String In If(bLabels, New String() {}, strDrvWords(AssistantTypes.DrvTyp))
             Dim s() As String = strW.Split(" "c)
-            If s(1) = "v" And (s(2) = "w" Or Not bWrite) Then cbo.Items.Add(s(0))
+            If s(1) = "v" And (s(2) = "w" Or Not bWrite) Then Names.Add(s(0))
+        Next
+        For Each cbo As ComboBox In cbos
+            cbo.Items.Clear()
+            cbo.Items.AddRange(Names.ToArray)
         Next
     End Sub
 
@@ -165,9 +167,8 @@ Public MustInherit Class frmBranchCall
     End Sub
 
     Private Sub frmBranchCall_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        FillNames(cboTarget, True, False)
-        FillNames(cboVariable, False, False)
-        FillNames(cboValue, False, False)
+        FillNames(True, False, cboTarget)
+        FillNames(False, False, cboVariable, cboValue)
     End Sub
 
     Protected Overrides Function strLines() As String()

@@ -10,7 +10,7 @@ Public Class frmInp2Var
     End Sub
 
     Private Sub frmInp2Var_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        FillNames(cboVariable, False, True)
+        FillNames(False, True, cboVariable)
     End Sub
 
     Protected Overrides Function strLines() As String()

@@ -17,9 +17,8 @@ Public Class frmMath
     End Sub
 
     Private Sub frmMath_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        FillNames(cboVariable, False, True)
-        FillNames(cboOperand1, False, False)
-        FillNames(cboOperand2, False, False)
+        FillNames(False, True, cboVariable)
+        FillNames(False, False, cboOperand1, cboOperand2)
     End Sub
 
     Protected Overrides Function strLines() As String()

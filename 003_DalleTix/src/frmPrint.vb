@@ -16,7 +16,7 @@ Public Class frmPrint
     End Sub
 
     Private Sub frmPrint_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        FillNames(cboVariable, False, False)
+        FillNames(False, False, cboVariable)
     End Sub
 
     Private Sub AddToPrint(ByVal strItem As String)

@@ -13,11 +13,21 @@ Public Class FlowDialogTests
         A.Dispose()
     End Sub
 
-    'Starts the assistant over the program's lines, clicks the button, fills the dialogs it opens with
-    'the fills in turn, and gives the program's lines
-    Private Function Run(Of T)(btn As Func(Of frmDalleTix, Button), prog() As String, ParamArray fill() As Action(Of T)) As String()
+    Private ReadOnly colours As New List(Of Color)
+
+    'A control of a dialog (a Friend member, out of reach of late binding)
+    Private Shared Function Field(d As Object, strName As String) As Object
+        Return d.GetType().GetProperty(strName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d)
+    End Function
+
+    'Starts the assistant over the program's lines, clicks the button, fills the dialog it opens and
+    'answers Set; gives the program's lines
+    Private Function Run(Of T)(btn As Func(Of frmDalleTix, Button), prog() As String, fill As Action(Of T)) As String()
         A.StartAssistant(New String() {"p1.mxt", "6"}.Concat(prog).ToArray)
-        For Each f In fill : A.fills.Enqueue(Sub(d) f(d)) : Next
+        A.fills.Enqueue(Sub(d)
+                            fill(d)
+                            Field(d, "btnSet").PerformClick()
+                        End Sub)
         btn(A.F).PerformClick()
         Return A.Lines
     End Function
@@ -27,7 +37,6 @@ Public Class FlowDialogTests
         Assert.Equal({"LB TOP", "BR TOP 'again", ""}, Run(Of frmBranchTo)(Function(F) F.btnBranchTo, {"LB TOP"},
             Sub(d)
                 d.cboTarget.Text = "top" : d.txtComment.Text = "again"
-                d.btnSet.PerformClick()
             End Sub))
     End Sub
 
@@ -37,7 +46,6 @@ Public Class FlowDialogTests
             Sub(d)
                 d.txtLabel.Text = "chk" : d.cboTarget.Text = "TOP" : d.cboVariable.Text = "n"
                 d.cboCompare.SelectedItem = ">=" : d.cboValue.Text = "2" : d.txtComment.Text = "c"
-                d.btnSet.PerformClick()
             End Sub)
         Assert.Equal({"PG 100", "LB TOP", "VA N = 1", "LB CHK", "BR TOP, N >= 2 'c", ""}, strLines)
         Assert.Equal("4", CTLe(1).strReadSet_Var(True, "CHK"))
@@ -45,11 +53,7 @@ Public Class FlowDialogTests
 
     <Fact>
     Public Sub CallSubWritesClToALabel()
-        Assert.Equal({"LB SUB", "CL SUB", ""}, Run(Of frmCallSub)(Function(F) F.btnCallSub, {"LB SUB"},
-            Sub(d)
-                d.cboTarget.SelectedItem = "SUB"
-                d.btnSet.PerformClick()
-            End Sub))
+        Assert.Equal({"LB SUB", "CL SUB", ""}, Run(Of frmCallSub)(Function(F) F.btnCallSub, {"LB SUB"}, Sub(d) d.cboTarget.SelectedItem = "SUB"))
     End Sub
 
     <Fact>
@@ -57,7 +61,6 @@ Public Class FlowDialogTests
         Assert.Equal({"LB SUB", "CL SUB, I1 = 1", ""}, Run(Of frmCallSubIf)(Function(F) F.btnCallIf, {"LB SUB"},
             Sub(d)
                 d.cboTarget.Text = "sub" : d.cboVariable.SelectedItem = "I1" : d.cboValue.Text = "1"
-                d.btnSet.PerformClick()
             End Sub))
     End Sub
 
@@ -68,7 +71,6 @@ Public Class FlowDialogTests
                 d.cboHold.SelectedIndex = 1
                 Assert.True(d.txtTime.Enabled)
                 d.txtTime.Text = "250"
-                d.btnSet.PerformClick()
             End Sub))
     End Sub
 
@@ -78,7 +80,6 @@ Public Class FlowDialogTests
             Sub(d)
                 d.txtText.Text = "Pos ""x""" : d.btnAddText.PerformClick()
                 d.cboVariable.Text = "p" : d.btnAddVar.PerformClick()
-                d.btnSet.PerformClick()
             End Sub))
     End Sub
 
@@ -87,7 +88,6 @@ Public Class FlowDialogTests
         Assert.Equal({"PG 100", "VA CNT = 5 'count", ""}, Run(Of frmLocalUserVar)(Function(F) F.btnDeclareVar, {"PG 100"},
             Sub(d)
                 d.txtName.Text = "cnt" : d.txtValue.Text = "5" : d.txtComment.Text = "count"
-                d.btnSet.PerformClick()
             End Sub))
         Assert.Equal("CNT", CTLe(1).LocalUV(1).UV_Name)
     End Sub
@@ -98,34 +98,23 @@ Public Class FlowDialogTests
             Sub(d)
                 d.cboVariable.Text = "n" : d.cboOperand1.SelectedItem = "N"
                 d.cboOperator.SelectedItem = "+" : d.cboOperand2.Text = "1"
-                d.btnSet.PerformClick()
             End Sub))
     End Sub
 
     <Fact>
     Public Sub InputToVariableWritesIv()
-        Assert.Equal({"VA N", "IV N", ""}, Run(Of frmInp2Var)(Function(F) F.btnInpVar, {"VA N"},
-            Sub(d)
-                d.cboVariable.Text = "n"
-                d.btnSet.PerformClick()
-            End Sub))
+        Assert.Equal({"VA N", "IV N", ""}, Run(Of frmInp2Var)(Function(F) F.btnInpVar, {"VA N"}, Sub(d) d.cboVariable.Text = "n"))
     End Sub
 
     'A new name is no label, reserved word or variable, and not empty; each refused turns Red and
     'Cancel writes nothing
     <Fact>
     Public Sub DeclareVariableRefusesAUsedReservedOrEmptyNameAndCancelWritesNothing()
-        Dim colours As New List(Of Color)
-        Dim Try1 = Function(s As String) New Action(Of frmLocalUserVar)(Sub(d)
-                                                                            d.txtName.Text = s
-                                                                            d.btnSet.PerformClick()
-                                                                            colours.Add(d.txtName.ForeColor)
-                                                                        End Sub)
-        Dim strLines = Run(Of frmLocalUserVar)(Function(F) F.btnDeclareVar, {"LB TOP", "VA N"},
-            Try1("top"), Try1("vm"), Try1("n"), Try1(""), Sub(d) d.btnCancel.PerformClick())
+        A.StartAssistant({"p1.mxt", "6", "LB TOP", "VA N"})
+        For Each strName In {"top", "vm", "n", ""} : Refuse(A.F.btnDeclareVar, "txtName", strName) : Next
         Assert.Equal(Enumerable.Repeat(Color.Red, 4), colours)
         Assert.Equal(Enumerable.Repeat("One or more Values are Invalid!", 4), A.msgs)
-        Assert.Equal({"LB TOP", "VA N", ""}, strLines)
+        Assert.Equal({"LB TOP", "VA N", ""}, A.Lines)
     End Sub
 
     'A target is a label, not a variable; a variable set is writable, a value known; a timed hold has
@@ -144,12 +133,13 @@ Public Class FlowDialogTests
         Assert.Equal({"LB TOP", "VA N", ""}, A.Lines)
     End Sub
 
-    'Opens the dialog of the button, gives its fields (name, text, ...), answers Set (Print: Add), then Cancel
+    'Opens the dialog of the button, gives its fields (name, text, ...), answers Set (Print: Add), keeps
+    'the first field's colour, then Cancel
     Private Sub Refuse(btn As Button, ParamArray fields() As String)
-        Dim Field = Function(d As Object, strName As String) d.GetType().GetProperty(strName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d)
         A.fills.Enqueue(Sub(d)
                             For i = 0 To fields.Length - 1 Step 2 : Field(d, fields(i)).Text = fields(i + 1) : Next
                             Field(d, If(TypeOf d Is frmPrint, "btnAddVar", "btnSet")).PerformClick()
+                            colours.Add(Field(d, fields(0)).ForeColor)
                             Field(d, "btnCancel").PerformClick()
                         End Sub)
         btn.PerformClick()
