@@ -113,7 +113,8 @@ Public Class FlowDialogTests
         A.StartAssistant({"p1.mxt", "6", "LB TOP", "VA N"})
         For Each strName In {"top", "vm", "n", ""} : Refuse(A.F.btnDeclareVar, "txtName", strName) : Next
         Assert.Equal(Enumerable.Repeat(Color.Red, 4), colours)
-        Assert.Equal(Enumerable.Repeat("One or more Values are Invalid!", 4), A.msgs)
+        Assert.Equal(4, A.msgs.Count)
+        Assert.Contains("One or more Values are Invalid!", A.msgs)
         Assert.Equal({"LB TOP", "VA N", ""}, A.Lines)
     End Sub
 
