@@ -864,6 +864,19 @@ Public Module StartUpModule
             If ActiveWindow.Type = WinType.Document Then S = CTLe(iActiveDoc).mcRead_MCodeVar("S" & i)
             P(i).IO_Type = Val(S.VAL) : P(i).IO_Active = Val(S.VAL2) : P(i).IO_SrcSnk = Val(S.VAL3)
         Next
+        'Drive types that set their points with IS and OS keep inputs 1-4 in GlobalIO1-4, the analog input
+        'in GlobalI5 and outputs 1-3 in GlobalIO9-11: at the drive's start values, then as the program's
+        'IS and OS lines set them
+        If iFindVF(GlobalVFs, "IS") = 0 Then Exit Sub
+        For i As Integer = 1 To 13
+            If P(i) IsNot Nothing Then P(i).IO_Type = If(i = 5, 9, If(i > 8, 16, 0)) : P(i).IO_Active = If(i = 5, 0, 1) : P(i).IO_Comment = ""
+        Next
+        If ActiveWindow.Type <> WinType.Document Then Exit Sub
+        For Each M As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(CTLe(iActiveDoc).rtbEditor.Text, _
+                "^[ \t]*([IO])S[ \t]*=?[ \t]*(\d+)[ \t]*,[ \t]*(\d+)[ \t]*,[ \t]*(\d+)", Text.RegularExpressions.RegexOptions.IgnoreCase Or Text.RegularExpressions.RegexOptions.Multiline)
+            Dim n As Integer = Val(M.Groups(2).Value) + If(M.Groups(1).Value.ToUpper = "O", 8, 0)
+            If (n >= 1 And n <= 5) Or (n >= 9 And n <= 11) Then P(n).IO_Type = Val(M.Groups(3).Value) : P(n).IO_Active = Val(M.Groups(4).Value)
+        Next
     End Sub
 
     'Current value of a drive variable as the assistant dialogs show it: the active program's

@@ -1,4 +1,11 @@
-'Assistant dialog shell, finished in its own issue
+''' <summary>
+''' Config. Input (drive types 1-4): the type and active level of inputs 1-4, IS = n, type, active.
+''' </summary>
 Public Class frmConfigInput
-    Inherits Form
+    Inherits IODialog
+
+    Public Sub New()
+        Text = "Configure Inputs"
+        AddInputs()
+    End Sub
 End Class

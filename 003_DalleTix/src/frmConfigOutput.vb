@@ -1,4 +1,11 @@
-'Assistant dialog shell, finished in its own issue
+''' <summary>
+''' Config. Output (drive types 1-4): the type and active level of outputs 1-3, OS = n, type, active.
+''' </summary>
 Public Class frmConfigOutput
-    Inherits Form
+    Inherits IODialog
+
+    Public Sub New()
+        Text = "Configure Outputs"
+        AddOutputs()
+    End Sub
 End Class

@@ -1,4 +1,10 @@
-'Assistant dialog shell, finished in its own issue
+''' <summary>
+''' I/O of the MAM panel (drive types 3 and 7): the same points and commands (IS, OS) as frmGlobalIOSettings.
+''' </summary>
 Public Class frmGlobalMAMIOSettings
-    Inherits Form
+    Inherits frmGlobalIOSettings
+
+    Public Sub New()
+        Text = "MAM I/O Settings"
+    End Sub
 End Class

@@ -257,8 +257,9 @@ Public Class frmGlobalMDIIOSettings
                             iGet_Type = -1
                         End If
                     End If
-                ' Items 19 and 20 (ENCAOUT, ATTNOUT) match no case and return 0.
+                ' Items 19 and 20 (ENCAOUT, ATTNOUT) are no type a drive of these types takes.
                 Case 16 : iGet_Type = .SelectedIndex + 7
+                Case 19, 20 : iGet_Type = -1
 
                 Case 17, 18
                     If AssistantTypes.WinTyp = 2 Then
@@ -330,7 +331,7 @@ Public Class frmGlobalMDIIOSettings
             If ((lChanged And &H20) = &H20) Or ((lChanged And &H80000) = &H80000) Then MakeLoad_Cmd("S5 = " & LocalI5.IO_Type.ToString & ", " & LocalI5.IO_Active.ToString, LocalI5.IO_Comment, True, False)
 
             '7, 8
-            If ActiveWindow.Type = 6 Then
+            If AssistantTypes.DrvTyp = 6 Then
                 ' IO 5, 7, 8 and 13 commands carry only type and active level, with no source/sink
                 ' value. For example, "S7 = 49, 1".
                 If ((lChanged And &H80) = &H80) Or ((lChanged And &H200000) = &H200000) Then MakeLoad_Cmd("S7 = " & LocalIO7.IO_Type.ToString & ", " & LocalIO7.IO_Active.ToString, LocalIO7.IO_Comment, True, False)
