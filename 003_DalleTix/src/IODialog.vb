@@ -84,7 +84,7 @@ Public Class IODialog
             Dim x As Integer = 12
             For i As Integer = 0 To 4
                 If Cells(i) Is Nothing Then Continue For
-                Dim C As Control = If(iHead = 1, New Label With {.Text = {"", "Type", "Active", "Src/Snk", "Comment"}(i)}, Cells(i))
+                Dim C As Control = If(iHead = 1, New Label With {.Text = {"", "Type", If(Codes Is iAnalog, "Level", "Active"), "Src/Snk", "Comment"}(i)}, Cells(i))
                 C.SetBounds(x, iTop + If(TypeOf C Is Label, 3, 0), {85, 110, 80, 80, 170}(i), 21)
                 Controls.Add(C)
                 x += C.Width + 5
