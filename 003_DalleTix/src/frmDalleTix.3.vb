@@ -356,7 +356,7 @@ Partial Public Class frmDalleTix
 
 #Region "Private Sub mnuNewTerminalWin_MouseUp(sender As Object, e As MouseEventArgs)"
     Private Sub mnuNewTerminalWin_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) _
-       Handles mnuNewTermWindow.MouseUp
+       Handles mnuNewTermWindow.MouseUp, mnuNewTerminalWin.MouseUp
 
         WindowCt += 1
         ReDim Preserve Windows(WindowCt)
@@ -652,7 +652,7 @@ Partial Public Class frmDalleTix
             Else
                 ' First save of a terminal uses its window name in the user folder, e.g.
                 ' Terminal3.txt; no backup is made for this new name.
-                strCOMM_FileName = strUser_Dir & "\" & ANSI_Win(iActiveCom).Window.Name & ".txt"
+                strCOMM_FileName = Path.Combine(strUser_Dir, ANSI_Win(iActiveCom).Window.Name & ".txt")
             End If
             strFileData = ""
             With NT(iActiveCom).CTLt.vellenoComm

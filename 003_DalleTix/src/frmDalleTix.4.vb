@@ -95,7 +95,7 @@ Partial Public Class frmDalleTix
 
             ' The default name for saving received port data is the window name plus ".txt" in the
             ' user directory.
-            StartUpModule.strCOMM_FileName = StartUpModule.strUser_Dir & "\" & StartUpModule.ANSI_Win(StartUpModule.iActiveCom).Window.Name & ".txt"
+            StartUpModule.strCOMM_FileName = Path.Combine(StartUpModule.strUser_Dir, StartUpModule.ANSI_Win(StartUpModule.iActiveCom).Window.Name & ".txt")
             hFileName = My.Computer.FileSystem.GetFileInfo(StartUpModule.strCOMM_FileName) 'returns hFileName.directoryname
             strFileName = hFileName.Name
             strExt = hFileName.Extension

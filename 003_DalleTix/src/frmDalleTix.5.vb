@@ -228,7 +228,7 @@ Partial Public Class frmDalleTix
 
     End Sub
 
-    Private Sub mnuCapture_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuCapture_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCapture.MouseUp
 
         'Capture Tab - Drive terminal spots
         '--------------------------------
@@ -728,7 +728,7 @@ L0:
         If ActiveWindow.Type = EDITOR Then CTLe(iActiveDoc).rtbEditor.Select(0, CTLe(iActiveDoc).rtbEditor.TextLength)
     End Sub
 
-    Private Sub mnuUpgrade_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuUpgrade_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuUpgrade.MouseUp
         Dim iResponse As DialogResult
         Dim strMsg As String = ""
         ' Yes means an acceptable file was chosen; No means the wrong file, and the name expected
@@ -773,7 +773,7 @@ L0:
     'Drive Terminal Tab
     '-------------------------------------------------
 
-    Private Sub tsbtnClearTerminal_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbtnClearTerminal_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbtnClearTerminal.Click
         ' Only the active terminal's text is cleared.
         NT(iActiveCom).CTLt.vellenoComm.ctlText = ""
     End Sub
@@ -807,7 +807,7 @@ L0:
     End Sub
 
 
-    Private Sub mnuFindComm_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuFindComm_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFindComm.Click
         mnuFindComm.Checked = True
         frmFindCommSetting.ShowDialog(Me)
     End Sub

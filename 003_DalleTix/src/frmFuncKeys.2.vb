@@ -19,7 +19,7 @@ Partial Public Class frmFuncKeys
     Private Sub btnCancel_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
 
         ' Closes without writing anything back to ANSI_Win.
-        Me.Dispose()
+        Me.Close()
 
     End Sub
 
@@ -51,7 +51,7 @@ Partial Public Class frmFuncKeys
         NT(iActiveCom).CTLt.Fill_Func_Keys()
 
         pkt = Nothing
-        Me.Dispose()
+        Me.Close()      'FormClosing disposes it; on Mono a plain Dispose leaves the main window disabled
 
     End Sub
 
@@ -117,6 +117,9 @@ Partial Public Class frmFuncKeys
         End With
 
         iFunc_Index = NT(iActiveCom).CTLt.iFunc_Index
+        For Each c As Control In gbxCaptions.Controls.Cast(Of Control).Concat(gbxContents.Controls.Cast(Of Control))
+            c.ContextMenu = Nothing     'Mono's own text-box menu would hide mnuCaption and mnuContents
+        Next
 
         Hide_TreeView()
 

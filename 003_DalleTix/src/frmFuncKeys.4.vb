@@ -227,6 +227,7 @@ Partial Public Class frmFuncKeys
                                         'asseses if active comm port has function key screen(s)
                                         'Sets starting point for Function Name and Contents
                                         If CInt(Mid(strElement, 6)) > 0 Then
+                                            iWindow = CInt(Mid(strElement, 6))
                                             If iActiveTerminal = 0 Then
                                                 iButtonCt = 5
                                                 iButtonBase = 1
@@ -314,6 +315,7 @@ Partial Public Class frmFuncKeys
                             End Select
                         End If
                     Loop
+                    .Close()
                 End With
             ElseIf iFileNum.Extension.ToLower = ".ltm" Then 'Get data from an INI file
                 strSecName = "MDRIVE PROGRAMMER VERSION"

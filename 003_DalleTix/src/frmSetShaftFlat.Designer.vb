@@ -79,18 +79,18 @@ Partial Class frmSetShaftFlat
         'btnNext
         '
         Me.btnNext.Enabled = False
-        Me.btnNext.Location = New System.Drawing.Point(109, 254)
+        Me.btnNext.Location = New System.Drawing.Point(109, 252)
         Me.btnNext.Name = "btnNext"
-        Me.btnNext.Size = New System.Drawing.Size(62, 19)
+        Me.btnNext.Size = New System.Drawing.Size(62, 23)
         Me.btnNext.TabIndex = 4
         Me.btnNext.Text = "Next"
         Me.btnNext.UseVisualStyleBackColor = True
         '
         'btnDone
         '
-        Me.btnDone.Location = New System.Drawing.Point(207, 254)
+        Me.btnDone.Location = New System.Drawing.Point(207, 252)
         Me.btnDone.Name = "btnDone"
-        Me.btnDone.Size = New System.Drawing.Size(62, 19)
+        Me.btnDone.Size = New System.Drawing.Size(62, 23)
         Me.btnDone.TabIndex = 5
         Me.btnDone.Text = "Done"
         Me.btnDone.UseVisualStyleBackColor = True

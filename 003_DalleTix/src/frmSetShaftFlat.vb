@@ -50,7 +50,7 @@ Public Class frmSetShaftFlat
         End With
         ' Port settings must be in place before bEstablish_Connection opens the port.
         With spShaftFlat
-            .PortName = "Com" & CStr(ANSI_Win(iActCom).Port)
+            .PortName = "COM" & CStr(ANSI_Win(iActCom).Port)
             .BaudRate = Val(ANSI_Win(iActCom).Settings)
             .Parity = IO.Ports.Parity.None
             .DataBits = 8
@@ -253,6 +253,10 @@ Public Class frmSetShaftFlat
             bDelayDone = True
         End If
         Application.DoEvents()
+        Close()     'FormClosed disposes it; on Mono a plain Dispose leaves the main window disabled
+    End Sub
+
+    Private Sub frmSetShaftFlat_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         Dispose()
     End Sub
 
@@ -314,9 +318,9 @@ Public Class frmSetShaftFlat
                     SFSock.Disconnect(False)
                     ' Binding to port 0 lets the system choose the local port on the chosen
                     ' network card.
-                    EndPt = New Net.IPEndPoint(Net.IPAddress.Parse(ANSI_Win(iActiveCom).NICIPAddress), 0)
+                    EndPt = New Net.IPEndPoint(Net.IPAddress.Parse(ANSI_Win(iActCom).NICIPAddress), 0)
                     SFSock.Bind(EndPt)
-                    EndPt = New Net.IPEndPoint(Net.IPAddress.Parse(ANSI_Win(iActiveCom).IPAddress), 503)
+                    EndPt = New Net.IPEndPoint(Net.IPAddress.Parse(ANSI_Win(iActCom).IPAddress), 503)
                     SFSock.Connect(EndPt)
                     SFSock.SynchronizingObject = Me
                     Application.DoEvents()
@@ -330,7 +334,7 @@ Public Class frmSetShaftFlat
                 Timer5.Stop()
                 tsslRx.Text = ""
                 tsslTx.Text = ""
-                If ANSI_Win(iActiveCom).TCPIPEnabled Then
+                If ANSI_Win(iActCom).TCPIPEnabled Then
                     SFSock.Disconnect(False)
                 Else
                     spShaftFlat.Close()
@@ -351,7 +355,7 @@ Public Class frmSetShaftFlat
         strSF_Response = ""
         Try
             bSendComm = True
-            If ANSI_Win(iActiveCom).TCPIPEnabled Then
+            If ANSI_Win(iActCom).TCPIPEnabled Then
                 ' Encoding.GetEncoding(0) is the system default ANSI code page.
                 SFSock.Send(System.Text.Encoding.GetEncoding(0).GetBytes(strMsg))
                 Delay_MSec(iDelay)
@@ -391,6 +395,7 @@ Public Class frmSetShaftFlat
             Timer3.Enabled = True
             Do While Not bDelayDone
                 Application.DoEvents()
+                If spShaftFlat.IsOpen AndAlso spShaftFlat.BytesToRead > 0 Then strSF_Response &= spShaftFlat.ReadExisting     'Mono raises no DataReceived
             Loop
         End If
     End Sub
@@ -413,11 +418,11 @@ Public Class frmSetShaftFlat
                 Application.DoEvents()
                 bConnect_Comm(False)
                 Delay_MSec(1000)
-                iActCom = tempActCom
                 NT(iActCom).CTLt.Connect_Comm(bConnected)
+                iActCom = tempActCom
                 Delay_MSec(1000)
                 With spShaftFlat
-                    .PortName = "Com" & CStr(ANSI_Win(iActCom).Port)
+                    .PortName = "COM" & CStr(ANSI_Win(iActCom).Port)
                     .BaudRate = Val(ANSI_Win(iActCom).Settings)
                     .Parity = IO.Ports.Parity.None
                     .DataBits = 8
