@@ -28,7 +28,7 @@ Public Class frmUpDnLoad
         Me.BeginInvoke(New MethodInvoker(AddressOf Transfer))
     End Sub
 
-    Private Sub Transfer()
+    Protected Overridable Sub Transfer()
         Dim strSrc As String = If(strFrom = "", strSrcDestFile, strFrom)
         Dim strDst As String = If(strTo = "", strSrcDestFile, strTo)
         Me.Text = If(bUpLd, "Upload", "Download")

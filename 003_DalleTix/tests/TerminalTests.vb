@@ -160,22 +160,23 @@ Public Class TerminalTests
         Assert.Equal("pr a" & vbLf & "5000" & vbLf & ">", Cmd(1, "pr a"))
     End Sub
 
+    'Preferences > Terminal Settings with one change made in its dialog
+    Private Sub TerminalSettings(change As Action(Of Form))
+        act = Sub(d)
+                  change(d)
+                  CType(d.AcceptButton, Button).PerformClick()
+              End Sub
+        Click(F.tsmTerminal)
+    End Sub
+
     <Fact>
     Public Sub TerminalSettingsChangeTheBaudAndEthernetTalksOverTCP()
         StartDrive()
         Start({"Port=""7"""})
-        act = Sub(d)
-                  CType(d.Controls.Find("cboBaud", True)(0), ComboBox).SelectedItem = "19200"
-                  CType(d.AcceptButton, Button).PerformClick()
-              End Sub
-        Click(F.tsmTerminal)
+        TerminalSettings(Sub(d) CType(d.Controls.Find("cboBaud", True)(0), ComboBox).SelectedItem = "19200")
         Assert.Equal("COM7 19200,N,8,1 connected", NT(1).CTLt.lblStatus.Text)
         Assert.Equal("", Cmd(1, "PR VR"))
-        act = Sub(d)
-                  CType(d.Controls.Find("ckbTCP", True)(0), CheckBox).Checked = True
-                  CType(d.AcceptButton, Button).PerformClick()
-              End Sub
-        Click(F.tsmTerminal)
+        TerminalSettings(Sub(d) CType(d.Controls.Find("ckbTCP", True)(0), CheckBox).Checked = True)
         Assert.Equal("127.0.0.1:503 connected", NT(1).CTLt.lblStatus.Text)
         Assert.Equal("PR VR" & vbLf & "1.000" & vbLf & ">", Cmd(1, "PR VR"))
     End Sub
