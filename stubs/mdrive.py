@@ -5,7 +5,8 @@ It plays one drive on stdin/stdout; socat puts it on a pseudo-terminal linked to
     socat pty,link=COM1,raw,echo=0 EXEC:"python3 stubs/mdrive.py [--tty COM1 [--baud 9600]] [--tcp 127.0.0.1]"
 --tty LINK   the drive answers on the serial line only while the pty's rate (set by the program that opened the
              port) equals its own baud rate: BD (48, 96, 19, 38, 11 for 4800 .. 115200), start value from --baud
---tcp ADDR   the same drive also answers on ADDR port 503 (one connection at a time); it ends with the serial
+--tcp ADDR   the same drive also answers on ADDR port 503 (one connection at a time; it waits while another
+             program holds the port and says on stderr when it listens); it ends with the serial
              side (socat) when --tty is given, else it runs on: python3 stubs/mdrive.py --tcp 127.0.0.1 </dev/null
 --index N    the count from the start of a home-to-index move (HI) to the index mark (default 30000)
 Command language: one command per line ending in CR. The drive echoes what it receives; after the CR it answers
@@ -21,6 +22,7 @@ import argparse
 import os
 import re
 import socket
+import sys
 import termios
 import threading
 import time
@@ -137,6 +139,8 @@ def serve_tcp(drive, addr):
         except OSError:
             time.sleep(0.5)
     srv.listen(1)
+    sys.stderr.write('mdrive: listening on %s:503\n' % addr)
+    sys.stderr.flush()
     while True:
         conn, _ = srv.accept()
         link = type('Link', (), {'line': b''})()

@@ -172,6 +172,7 @@ Public Class frmSetShaftFlat
                                                 ' value and polling goes on. Press Done to leave the
                                                 ' loop.
                                                 Do While bMV
+                                                    If IsDisposed Then Exit Sub     'Done was pressed
                                                     iMovingPos = iMovingPos + 1
                                                     rtbFindFlat.SelectionColor = Color.Red
                                                     rtbFindFlat.SelectionStart = iMovingPos

@@ -17,7 +17,7 @@ Public Class frmUpDnLoad
         Me.ControlBox = False
         Me.ShowInTaskbar = False
         Me.StartPosition = FormStartPosition.CenterParent
-        Me.ClientSize = New Size(360, 70)
+        Me.ClientSize = New Size(360, 80)
         Me.Padding = New Padding(8)
         Me.Controls.Add(pbTransfer)
         Me.Controls.Add(lblInfo)

@@ -64,19 +64,12 @@ Public Class TerminalTests
     Private Sub StartDrive(Optional baud As Integer = 9600)
         Dim stub = Path.GetFullPath(Path.Combine(appDir, "../../../stubs/mdrive.py"))
         File.Delete(Path.Combine(appDir, "COM7"))
-        socat = Process.Start(New ProcessStartInfo("socat", "pty,link=COM7,raw,echo=0 EXEC:""python3 " & stub & " --tty COM7 --baud " & baud & " --tcp 127.0.0.1""") With {.UseShellExecute = False, .WorkingDirectory = appDir})
-        Assert.True(Wait(Function() File.Exists(Path.Combine(appDir, "COM7")) AndAlso TcpOpen(), 20000))
+        socat = Process.Start(New ProcessStartInfo("socat", "pty,link=COM7,raw,echo=0 EXEC:""python3 " & stub & " --tty COM7 --baud " & baud & " --tcp 127.0.0.1""") With {.UseShellExecute = False, .WorkingDirectory = appDir, .RedirectStandardError = True})
+        Dim bListening As Boolean       'port 503 may be another run's stand-in's for a while
+        AddHandler socat.ErrorDataReceived, Sub(o, e) bListening = bListening OrElse (e.Data & "").Contains("listening")
+        socat.BeginErrorReadLine()
+        Assert.True(Wait(Function() File.Exists(Path.Combine(appDir, "COM7")) And bListening, 300000))
     End Sub
-
-    Private Function TcpOpen() As Boolean
-        Try
-            Using c As New Net.Sockets.TcpClient("127.0.0.1", 503)
-            End Using
-            Return True
-        Catch ex As Exception
-            Return False
-        End Try
-    End Function
 
     Private Sub Signal(sig As String)
         Process.Start("kill", "-" & sig & " " & socat.Id).WaitForExit()
@@ -340,5 +333,25 @@ Public Class TerminalTests
         Assert.Equal({"21200", "21200"}, strValues)
         Assert.True(ANSI_Win(1).Connected And ANSI_Win(2).Connected)
         Assert.Equal("pr fs" & vbLf & "21200" & vbLf & ">", Cmd(1, "pr fs"))
+    End Sub
+
+    <Fact>
+    Public Sub ShaftFlatDoneWhileTheDriveMovesEndsTheRun()
+        StartDrive()
+        Start({"Port=""7"""})
+        Dim strPosted As String = ""
+        act = Sub(d)
+                  Dim s As frmSetShaftFlat = d
+                  If s.rtbFindFlat.Text.Contains("Moving") Then
+                      s.btnDone.PerformClick()
+                  ElseIf s.btnNext.Enabled And s.rtbFindFlat.Text <> strPosted Then
+                      strPosted = s.rtbFindFlat.Text
+                      s.BeginInvoke(New MethodInvoker(AddressOf s.btnNext.PerformClick))     'the watcher goes on meanwhile
+                  End If
+              End Sub
+        F.mnuShaftFlatPos.PerformClick()
+        Assert.Empty(msgs)
+        Assert.True(ANSI_Win(1).Connected)
+        Assert.Equal("pr fs" & vbLf & "0" & vbLf & ">", Cmd(1, "pr fs"))
     End Sub
 End Class
