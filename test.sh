@@ -8,9 +8,12 @@ dotnet build LexiumSuite.sln -nologo -v q -clp:ErrorsOnly
 stubs/pdfprinter.sh   # stand-in printer (CUPS + cups-pdf) for the print test
 gcc -shared -fPIC -o build/ptyshim.so stubs/ptyshim.c -ldl && export LD_PRELOAD=$PWD/build/ptyshim.so  # Mono SerialPort on a stand-in drive's pty (stubs/)
 runner=$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
+export MONO_GC_PARAMS=nursery-size=64m   # fewer collections while a test runs (see 003_DalleTix/tests/EachTestAlone.vb)
+run() { timeout -k 10 1800 xvfb-run -a mono "$runner" $(ls build/tests/*/*.Tests.dll) -parallel none -noshadow 2>&1 | tee build/tests.log; return ${PIPESTATUS[0]}; }
 set +e
-xvfb-run -a mono "$runner" $(ls build/tests/*/*.Tests.dll) -parallel none -noshadow 2>&1 | tee build/tests.log
-rc=${PIPESTATUS[0]}
+run; rc=$?
+# Mono 6.8 can still crash natively in libgdiplus (exit 134) or hang in its crash reporter (timeout, 124): once more
+if [ $rc -ge 124 ]; then echo "mono ended with $rc: running the tests once more"; run; rc=$?; fi
 set -e
 grep -v 'GRAND TOTAL' build/tests.log | sed -n 's/.*Total: *\([0-9]*\), Errors: *\([0-9]*\), Failed: *\([0-9]*\), Skipped: *\([0-9]*\).*/\1 \2 \3 \4/p' |
   awk '{t+=$1; f+=$2+$3; s+=$4} END {printf "%d passed, %d failed\n", t-f-s, f}'

@@ -42,7 +42,11 @@ Public Class AssistantTests
             Dim Fill = fills.Dequeue()
             bFilling = True
             d.BeginInvoke(Sub()             'from the message loop, so that its message boxes get answered
-                              Fill(d)
+                              Try
+                                  Fill(d)
+                              Catch ex As Exception     'a failed fill closes its dialog, so the test fails instead of waiting
+                                  msgs.Add("Fill: " & ex.ToString) : d.Dispose()
+                              End Try
                               bFilling = False
                           End Sub)
         Next
