@@ -10,7 +10,9 @@ It plays one drive on stdin/stdout; socat puts it on a pseudo-terminal linked to
              side (socat) when --tty is given, else it runs on: python3 stubs/mdrive.py --tcp 127.0.0.1 </dev/null
 --index N    the count from the start of a home-to-index move (HI) to the index mark (default 30000)
 Command language: one command per line ending in CR. The drive echoes what it receives; after the CR it answers
-CR LF, then for `PR <name>` the stored value and CR LF, then the prompt ">". `<name>=<value>` stores the value.
+CR LF, then for `PR <name>` the stored value and CR LF, then the prompt ">". `<name>=<value>` stores the value
+(of `a <op> b` too, whole numbers and names with + - * / % & | ^ !). `PR "text", <name>, ...` prints the items
+joined; `VA <name> [= <value>]` makes a user variable; `MA`/`MR <n>` set the position P, `SL <n>` the velocity V.
 `PG <addr>` starts storing program lines, `PG` alone ends it; `CP` clears the program, `L` lists it line by line,
 `S` saves it. `HI <type>`/`HM <type>` move to the index while the drive is enabled (DE=1): MV reads 1 for one
 second, then C1 holds the index count. `UG` takes firmware as S-records, one per line, each answered with the
@@ -33,6 +35,7 @@ START = dict(
     A=1000000, D=1000000, MT=5, VI=400, VM=768000, SL=0, VF=0, FE=100, FM=0, CM=0, CI=0, ID=0, DD=0, SD=0,
     EA=0, IA=0, AO=0, SP=0, WT=0, AS=0, EL=512, CB=0, LD=0, LG=0, MU=51200, MF=0, TQ=1, SS=0, LT=0,
     AF=0, AC=0, AD=0, AA=0, AM=0, EE=0, MS=256, C1=0, C2=0, FS=0, P=0,
+    DB=0, SF=15, SM=0, PM=0, OT=0, O1=0, O2=0, O3=0, IS=0, OS=0, **{'S%d' % i: '0, 0, 0' for i in range(1, 14)},
     V=0, MV=0, VC=0, LL=0, LR=0, ST=0, T=25, AI=0, AV=0, BV=24, VT=0, ER=0, VR='1.000', HV='1.0', BT='1.00')
 BAUDS = {'48': 4800, '96': 9600, '19': 19200, '38': 38400, '11': 115200}
 SPEEDS = {termios.B4800: 4800, termios.B9600: 9600, termios.B19200: 19200, termios.B38400: 38400,
@@ -103,17 +106,37 @@ class Drive:
             self.params.update(MV='1', C1='0')
             self.move_end = time.time() + 1
             return b'>'
-        m = re.fullmatch(r'(?i)PR\s+(\w+)', cmd)
-        if m and m.group(1).upper() in self.params:
-            return (self.params[m.group(1).upper()] + '\r\n>').encode('latin-1')
+        m = re.fullmatch(r'(?i)(MA|MR|SL)\s+(-?\d+)(,\s*1)?', cmd)
+        if m:
+            key = 'V' if word == 'SL' else 'P'
+            self.params[key] = str(int(m.group(2)) + (int(self.params['P']) if word == 'MR' else 0))
+            return b'>'
+        m = re.fullmatch(r'(?i)VA\s+([A-Z]\w*)(\s*=\s*(-?\d+))?', cmd)
+        if m and m.group(1).upper() not in self.params:
+            self.params[m.group(1).upper()] = m.group(3) or '0'
+            return b'>'
+        m, item = re.fullmatch(r'(?i)PR\s+(.+)', cmd), r'\s*("(?:[^"]|"")*"|\w+)\s*'
+        items = re.findall(item + '(?:,|$)', m.group(1)) if m and re.fullmatch('(%s,)*%s' % (item, item), m.group(1)) else []
+        if items and all(i[0] == '"' or i.upper() in self.params for i in items):
+            return (''.join(i[1:-1].replace('""', '"') if i[0] == '"' else self.params[i.upper()] for i in items) + '\r\n>').encode('latin-1')
         m = re.fullmatch(r'(\w+)\s*=\s*(.+)', cmd)
         if m and m.group(1).upper() in self.params:
-            self.params[m.group(1).upper()] = m.group(2).strip()
+            self.params[m.group(1).upper()] = self.value(m.group(2).strip())
             return b'>'
         if cmd == '':
             return b'>'
         self.params['ER'] = '1'
         return b'?'
+
+    def value(self, expr):
+        """A value to store: the text as given, or the result of one operand or "a op b" of numbers and names."""
+        m = re.fullmatch(r'(\w+)(?:\s*([-+*/%&|^!])\s*(\w+))?', expr)
+        ops = [self.params.get(o.upper(), o) for o in m.groups()[::2] if o] if m else []
+        if not ops or not all(re.fullmatch(r'-?\d+', o) for o in ops):
+            return expr
+        a, b = int(ops[0]), int(ops[-1])
+        return str({'+': a + b, '-': a - b, '*': a * b, '/': int(a / b) if b else a, '%': a % b if b else a, '&': a & b,
+                    '|': a | b, '^': a ^ b, '!': a & ~b}.get(m.group(2), a))
 
     def record(self, rec):
         """One firmware S-record: count and checksum checked; S0 names the version, S7-S9 end the transfer."""
