@@ -11,6 +11,7 @@ Public Class TerminalDialogTests
     Public Sub New()
         T.StartDrive()
         T.Start({"Port=""7"" Device=""1"""})
+        NT(1).CTLt.vellenoComm.rtbScreen.Focus()        'the active window
         T.F.mnuAssistant.PerformClick()
     End Sub
 
