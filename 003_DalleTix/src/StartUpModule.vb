@@ -838,12 +838,13 @@ Public Module StartUpModule
     End Sub
 
     'Sets the values a line gives a writable drive variable of a table ("VM = 5000", "S1 = 16, 1, 1"),
-    'when they are numbers
+    'when they are numbers, or for a trip the label it branches to ("TI = 2, ONINPUT", "TC = ONCAPT")
     Private Sub Set_Values(ByVal VFs() As MCode_VAR, ByVal strCode As String)
         Dim M As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(strCode, "^\s*(\w+)\s*=?\s*(.*?)\s*$")
         Dim i As Integer = iFindVF(VFs, M.Groups(1).Value)
         Dim V() As String = M.Groups(2).Value.Split(","c)
-        If i = 0 OrElse VFs(i).IVF <> "v" OrElse VFs(i).RDWR <> "w" OrElse V.Length > 3 OrElse Not V.All(Function(x) IsNumeric(x)) Then Exit Sub
+        If i = 0 OrElse VFs(i).IVF <> "v" OrElse VFs(i).RDWR <> "w" OrElse V.Length > 3 OrElse _
+           Not V.All(Function(x) IsNumeric(x) OrElse (VFs(i).CODE Like "T[ACIMPRT]" AndAlso bTestLabel(x.Trim))) Then Exit Sub
         VFs(i).VAL = V(0).Trim
         If V.Length > 1 Then VFs(i).VAL2 = V(1).Trim
         If V.Length > 2 Then VFs(i).VAL3 = V(2).Trim

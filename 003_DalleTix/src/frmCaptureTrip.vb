@@ -1,4 +1,8 @@
-'Assistant dialog shell, finished in its own issue
+'Trip On Capture: TC = label
 Public Class frmCaptureTrip
-    Inherits Form
+    Inherits frmTrip
+
+    Public Sub New()
+        MyBase.New("Trip On Capture", "TC", "")
+    End Sub
 End Class

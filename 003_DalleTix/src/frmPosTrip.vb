@@ -1,4 +1,8 @@
-'Assistant dialog shell, finished in its own issue
+'Position Trip: TP = position, label
 Public Class frmPosTrip
-    Inherits Form
+    Inherits frmTrip
+
+    Public Sub New()
+        MyBase.New("Position Trip", "TP", "Position", Integer.MinValue, Integer.MaxValue)
+    End Sub
 End Class

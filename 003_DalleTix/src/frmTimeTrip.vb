@@ -1,4 +1,8 @@
-'Assistant dialog shell, finished in its own issue
+'Trip On Time: TT = time in milliseconds, label
 Public Class frmTimeTrip
-    Inherits Form
+    Inherits frmTrip
+
+    Public Sub New()
+        MyBase.New("Trip On Time", "TT", "Time (1-65535 mSec)", 1, 65535)
+    End Sub
 End Class

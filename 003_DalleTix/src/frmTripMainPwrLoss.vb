@@ -1,4 +1,8 @@
-'Assistant dialog shell, finished in its own issue
+'Trip No MnPwr, on the loss of main power: TM = label
 Public Class frmTripMainPwrLoss
-    Inherits Form
+    Inherits frmTrip
+
+    Public Sub New()
+        MyBase.New("Trip On Main Power Loss", "TM", "")
+    End Sub
 End Class

@@ -1,4 +1,8 @@
-'Assistant dialog shell, finished in its own issue
+'HMT Trip, on the hybrid (AS) status: TA = status flags (1-31), label
 Public Class frmTripOnASStat
-    Inherits Form
+    Inherits frmTrip
+
+    Public Sub New()
+        MyBase.New("HMT Trip", "TA", "HMT Status Flags (1-31)", 1, 31)
+    End Sub
 End Class

@@ -10,10 +10,10 @@ Imports DalleTix.My
 Public Class AssistantTests
     Implements IDisposable
     Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "dalletix_assistant")
-    Private ReadOnly fills As New Queue(Of Action(Of Object))     'one per dialog shown, in turn
-    Private ReadOnly msgs As New List(Of String)
+    Friend ReadOnly fills As New Queue(Of Action(Of Object))     'one per dialog shown, in turn
+    Friend ReadOnly msgs As New List(Of String)
     Private bFilling As Boolean
-    Private F As frmDalleTix
+    Friend F As frmDalleTix
     Private WithEvents watcher As New Timer With {.Interval = 50}
 
     Public Sub New()
@@ -49,7 +49,7 @@ Public Class AssistantTests
     End Sub
 
     'Starts the main window with one editor per program: its file name, drive type and lines
-    Private Sub Start(ParamArray progs()() As String)
+    Friend Sub Start(ParamArray progs()() As String)
         Dim x = "<VALNOTRA_Terminal><Setup DocCt=""" & progs.Length & """/>"
         For i As Integer = 1 To progs.Length
             Dim strFile = Path.Combine(dir, progs(i - 1)(0))
@@ -63,7 +63,7 @@ Public Class AssistantTests
     End Sub
 
     'Starts as Start does, then shows the assistant of the active program's drive type
-    Private Sub StartAssistant(ParamArray progs()() As String)
+    Friend Sub StartAssistant(ParamArray progs()() As String)
         Start(progs)
         F.mnuAssistant.PerformClick()
     End Sub
@@ -73,7 +73,7 @@ Public Class AssistantTests
         Application.DoEvents()
     End Sub
 
-    Private Function Lines() As String()
+    Friend Function Lines() As String()
         Return CTLe(iActiveDoc).rtbEditor.Lines
     End Function
 
