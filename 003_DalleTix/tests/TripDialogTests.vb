@@ -4,7 +4,7 @@ Imports Xunit
 Imports DalleTix
 
 'The trip, trip enable and HMT dialogs of the assistant, opened from their panel buttons with a
-'program of drive type 1 (LMDxM), started as AssistantTests starts the program
+'program of drive type 1 (LMDxM) or 4 (LMMxM), started as AssistantTests starts the program
 Public Class TripDialogTests
     Implements IDisposable
     Private ReadOnly A As New AssistantTests
@@ -13,9 +13,10 @@ Public Class TripDialogTests
         A.Dispose()
     End Sub
 
-    'Starts with the assistant of a program and the caret at the start of its line iLine (from 0)
-    Private Sub StartAt(ByVal iLine As Integer, ParamArray strLines() As String)
-        A.StartAssistant(New String() {"p1.ixt", "1"}.Concat(strLines).ToArray)
+    'Starts with the assistant of a program of a drive type and the caret at the start of its line
+    'iLine (from 0)
+    Private Sub StartAt(ByVal strDevice As String, ByVal iLine As Integer, ParamArray strLines() As String)
+        A.StartAssistant(New String() {"p1.ixt", strDevice}.Concat(strLines).ToArray)
         With CTLe(1).rtbEditor
             .Select(.GetFirstCharIndexFromLine(iLine), 0)
         End With
@@ -33,7 +34,7 @@ Public Class TripDialogTests
     <InlineData("btnHybridTrip", "TA = 5, L1", "5", "31", "TA = 31, L2")>
     <InlineData("btnTripOnMainPwrLoss", "TM = L1", "", "", "TM = L2")>
     Public Sub EachTripShowsTheProgramsDefinitionAndWritesTheNewOneAtTheCaret(strButton As String, strLine As String, strShown As String, strValue As String, strWritten As String)
-        StartAt(3, "LB L1", "LB L2", strLine, "H")
+        StartAt("1", 3, "LB L1", "LB L2", strLine, "H")
         Dim shown As String() = Nothing
         A.fills.Enqueue(Sub(d As frmTrip)
                             shown = {d.txtValue.Text, d.cboLabel.Text}
@@ -49,7 +50,7 @@ Public Class TripDialogTests
 
     <Fact>
     Public Sub ATripRefusesAValueOutOfRangeALabelNotOfTheProgramAndAUsedNewLabelAndCancelWritesNothing()
-        StartAt(2, "PG 100", "LB L1")
+        StartAt("1", 2, "PG 100", "LB L1")
         Dim reds As New List(Of Boolean())
         For Each strTry As String() In {({"5", "L1", ""}), ({"1", "VM", ""}), ({"1", "", ""}), ({"1", "L1", "l1"})}
             Dim s = strTry
@@ -73,22 +74,22 @@ Public Class TripDialogTests
     End Sub
 
     <Fact>
-    Public Sub TripEnablesShowsTheEnabledTripsAndWritesTheirSum()
-        StartAt(1, "TE = 9", "H")
-        Dim shown As Boolean() = Nothing
+    Public Sub TripEnablesShowsTheEnabledTripsOfTheDriveTypeAndWritesTheirSum()
+        StartAt("4", 1, "TE = 9", "H")
+        Dim shown As Boolean()() = Nothing
         A.fills.Enqueue(Sub(d As frmTripEnables)
-                            shown = d.ckbTrip.Select(Function(c) c.Checked).ToArray
+                            shown = {d.ckbTrip.Select(Function(c) c.Checked).ToArray, d.ckbTrip.Select(Function(c) c.Enabled).ToArray}
                             d.ckbTrip(2).Checked = True
                             d.btnSet.PerformClick()
                         End Sub)
         Click("btnTripEnables")
-        Assert.Equal({True, False, False, True, False, False, False}, shown)
+        Assert.Equal({({True, False, False, True, False, False, False}), ({True, True, True, True, True, False, True})}, shown)
         Assert.Equal({"TE = 9", "TE = 13", "H", ""}, A.Lines)
     End Sub
 
     <Fact>
     Public Sub HmtShowsTheHybridModeAndWritesItsChange()
-        StartAt(1, "AS = 1", "H")
+        StartAt("1", 1, "AS = 1", "H")
         Dim bShown As Boolean
         A.fills.Enqueue(Sub(d As frmHMT)
                             bShown = d.ckbHybrid.Checked
