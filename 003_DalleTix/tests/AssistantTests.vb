@@ -49,7 +49,7 @@ Public Class AssistantTests
     End Sub
 
     'Starts the main window with one editor per program: its file name, drive type and lines
-    Friend Sub Start(ParamArray progs()() As String)
+    Private Sub Start(ParamArray progs()() As String)
         Dim x = "<VALNOTRA_Terminal><Setup DocCt=""" & progs.Length & """/>"
         For i As Integer = 1 To progs.Length
             Dim strFile = Path.Combine(dir, progs(i - 1)(0))
