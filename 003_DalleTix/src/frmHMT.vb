@@ -2,24 +2,25 @@
 Public Class frmHMT
     Inherits frmAssistantDialog
 
-    Friend WithEvents ckbHybrid As New CheckBox With {.Text = "Hybrid Motion Enabled (AS)"}
+    Friend WithEvents ckbHybrid As New CheckBox With {.Text = "On (AS)"}
     Private bHybrid As Boolean
 
     Public Sub New()
-        MyBase.New("HMT")
-        AddRow("", ckbHybrid)
+        MyBase.New("HMT", True)
+        AddRow("Hybrid Motion", ckbHybrid)
     End Sub
 
-    Protected Overrides Sub ShowValues()
+    Private Sub frmHMT_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         bHybrid = Val(strRead_Var("as")) <> 0
         ckbHybrid.Checked = bHybrid
     End Sub
 
+    'Blue when changed
     Private Sub ckbHybrid_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ckbHybrid.CheckedChanged
-        ShowState(ckbHybrid, True, ckbHybrid.Checked <> bHybrid)
+        ckbHybrid.ForeColor = If(ckbHybrid.Checked <> bHybrid, Color.Blue, Color.Black)
     End Sub
 
-    Protected Overrides Function strCommand() As String
-        Return "AS = " & If(ckbHybrid.Checked, 1, 0)
+    Protected Overrides Function strLines() As String()
+        Return {"AS = " & If(ckbHybrid.Checked, 1, 0)}
     End Function
 End Class

@@ -7,52 +7,34 @@
 Public MustInherit Class frmTrip
     Inherits frmAssistantDialog
 
-    Friend WithEvents txtValue As New TextBox
-    Friend WithEvents cboLabel As New ComboBox
-    Private ReadOnly strVar As String
-    Private ReadOnly bValue As Boolean
-    Private ReadOnly lMin, lMax As Long
-    'The value and label of the definition at load
-    Private strValue, strTripLabel As String
+    Friend WithEvents txtValue As New TextBox With {.Width = 120}
+    Friend WithEvents cboLabel As New ComboBox With {.Width = 120}
+    Private ReadOnly strVar As String, bValue As Boolean, lMin, lMax As Long
 
     'A trip with no value (strCaption "") has its label in VAL, others in VAL2
     Protected Sub New(ByVal strTitle As String, ByVal strVar As String, ByVal strCaption As String, Optional ByVal lMin As Long = 0, Optional ByVal lMax As Long = 0)
-        MyBase.New(strTitle)
+        MyBase.New(strTitle, True)
         Me.strVar = strVar : Me.lMin = lMin : Me.lMax = lMax
         bValue = strCaption.Length > 0
-        If bValue Then AddRow(strCaption, txtValue)
-        AddRow("Trip to Label", cboLabel)
+        If bValue Then AddRow(strCaption, Rule(txtValue, AddressOf bInRange))
+        AddRow("Trip to Label", Rule(cboLabel, AddressOf bLabel))
     End Sub
 
-    Protected Overrides Sub ShowValues()
-        Dim Trip As MCode_VAR
-        With CTLe(iActiveDoc)
-            For i As Integer = 1 To .iProgUV_Ct : cboLabel.Items.Add(.ProgUV(i).UV_Name) : Next
-            Trip = .mcRead_MCodeVar(strVar)
-        End With
-        If bValue Then strValue = If(bInRange(Trip.VAL), Trip.VAL, lMin.ToString) : txtValue.Text = strValue
-        strTripLabel = If(bValue, Trip.VAL2, Trip.VAL)
-        If strTripLabel = "0" Then strTripLabel = ""      'no trip defined
-        cboLabel.Text = strTripLabel
-        bShowStates()
-    End Sub
-
+    'A whole value in the trip's range
     Private Function bInRange(ByVal strNum As String) As Boolean
         Return IsNumeric(strNum) AndAlso Val(strNum) = Int(Val(strNum)) AndAlso Val(strNum) >= lMin AndAlso Val(strNum) <= lMax
     End Function
 
-    'A whole value in the trip's range; a label of the program
-    Protected Overrides Function bShowStates() As Boolean
-        Return MyBase.bShowStates() And (Not bValue OrElse ShowState(txtValue, bInRange(txtValue.Text.Trim), txtValue.Text.Trim <> strValue)) And _
-               ShowState(cboLabel, wFindLabel(cboLabel.Text.Trim, True, DummyUV, AssistantTypes.DrvTyp, iActiveDoc).Table = 3, _
-                         String.Compare(cboLabel.Text.Trim, strTripLabel, True) <> 0)
-    End Function
-
-    Private Sub Field_Changed() Handles txtValue.TextChanged, cboLabel.TextChanged
-        bShowStates()
+    'The program's definition of the trip (a value out of range shows the lowest; label "0": none)
+    Private Sub frmTrip_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        FillNames(True, False, cboLabel)
+        Dim Trip As MCode_VAR = CTLe(iActiveDoc).mcRead_MCodeVar(strVar)
+        If bValue Then txtValue.Text = If(bInRange(Trip.VAL), Trip.VAL, lMin.ToString)
+        cboLabel.Text = If(bValue, Trip.VAL2, Trip.VAL)
+        If cboLabel.Text = "0" Then cboLabel.Text = ""
     End Sub
 
-    Protected Overrides Function strCommand() As String
-        Return strVar & " = " & If(bValue, CLng(txtValue.Text) & ", ", "") & cboLabel.Text.Trim.ToUpper
+    Protected Overrides Function strLines() As String()
+        Return {strVar & " = " & If(bValue, CLng(txtValue.Text) & ", ", "") & strName(cboLabel)}
     End Function
 End Class

@@ -4,20 +4,19 @@ Public Class frmTripEnables
     Inherits frmAssistantDialog
 
     Private ReadOnly strTrips() As String = {"TI", "TP", "TC", "TT", "TR", "TA", "TM"}
-    Friend ReadOnly ckbTrip() As CheckBox
+    Friend ReadOnly ckbTrip() As CheckBox = strTrips.Select(Function(s) New CheckBox With {.Text = s}).ToArray
     Private iTE As Integer
 
     Public Sub New()
-        MyBase.New("Trip Enables")
-        ckbTrip = {"Input Trip", "Position Trip", "Trip On Capture", "Trip On Time", "Repeat Trip", "HMT Trip", "Trip On Main Power Loss"}. _
-            Select(Function(s, i) New CheckBox With {.Text = s & " (" & strTrips(i) & ")"}).ToArray
-        For Each C As CheckBox In ckbTrip
-            AddRow("", C)
-            AddHandler C.CheckedChanged, AddressOf ckbTrip_CheckedChanged
+        MyBase.New("Trip Enables", True)
+        Dim strNames() As String = {"Input Trip", "Position Trip", "Trip On Capture", "Trip On Time", "Repeat Trip", "HMT Trip", "Trip No Main Power"}
+        For i As Integer = 0 To 6
+            AddRow(strNames(i), ckbTrip(i))
+            AddHandler ckbTrip(i).CheckedChanged, AddressOf ckbTrip_CheckedChanged
         Next
     End Sub
 
-    Protected Overrides Sub ShowValues()
+    Private Sub frmTripEnables_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         iTE = Val(strRead_Var("te"))
         For i As Integer = 0 To 6
             ckbTrip(i).Enabled = strRead_Var(strTrips(i)) <> "Error"
@@ -25,11 +24,12 @@ Public Class frmTripEnables
         Next
     End Sub
 
+    'Blue when changed
     Private Sub ckbTrip_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
-        ShowState(sender, True, sender.Checked <> ((iTE And 1 << Array.IndexOf(ckbTrip, sender)) <> 0))
+        sender.ForeColor = If(sender.Checked <> ((iTE And 1 << Array.IndexOf(ckbTrip, sender)) <> 0), Color.Blue, Color.Black)
     End Sub
 
-    Protected Overrides Function strCommand() As String
-        Return "TE = " & Enumerable.Range(0, 7).Sum(Function(i) If(ckbTrip(i).Checked, 1 << i, 0))
+    Protected Overrides Function strLines() As String()
+        Return {"TE = " & Enumerable.Range(0, 7).Sum(Function(i) If(ckbTrip(i).Checked, 1 << i, 0))}
     End Function
 End Class
