@@ -3,6 +3,6 @@ Public Class frmTimeTrip
     Inherits frmTrip
 
     Public Sub New()
-        MyBase.New("Trip On Time", "TT", "Time (1-65535 mSec)", 1, 65535)
+        MyBase.New("Trip On Time", "TT", "mSec (1-65535)", 1, 65535)
     End Sub
 End Class

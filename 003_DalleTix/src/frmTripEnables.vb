@@ -9,7 +9,7 @@ Public Class frmTripEnables
 
     Public Sub New()
         MyBase.New("Trip Enables", True)
-        Dim strNames() As String = {"Input Trip", "Position Trip", "Trip On Capture", "Trip On Time", "Repeat Trip", "HMT Trip", "Trip No Main Power"}
+        Dim strNames() As String = {"Input Trip", "Position Trip", "Trip On Capture", "Trip On Time", "Repeat Trip", "HMT Trip", "Trip No MnPwr"}
         For i As Integer = 0 To 6
             AddRow(strNames(i), ckbTrip(i))
             AddHandler ckbTrip(i).CheckedChanged, AddressOf ckbTrip_CheckedChanged

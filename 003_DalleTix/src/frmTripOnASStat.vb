@@ -3,6 +3,6 @@ Public Class frmTripOnASStat
     Inherits frmTrip
 
     Public Sub New()
-        MyBase.New("HMT Trip", "TA", "HMT Status Flags (1-31)", 1, 31)
+        MyBase.New("HMT Trip", "TA", "Status (1-31)", 1, 31)
     End Sub
 End Class
