@@ -45,6 +45,7 @@ class Drive:
         self.line = b''
         self.index, self.tty, self.ttyfd = index, tty, None
         self.program, self.pgm, self.upgrade, self.move_end = [], False, False, 0
+        self.pos, self.target, self.moved = 0.0, None, time.time()
         self.lock = threading.Lock()
 
     def rate_ok(self):
@@ -85,6 +86,7 @@ class Drive:
             self.move_end = 0
             self.params.update(MV='0', C1=str(self.index), P=str(self.index))
         word = cmd.split(' ')[0].upper()
+        self.motion()
         if self.pgm:
             self.program.append(cmd)
             self.pgm = cmd.upper() != 'PG'
@@ -103,9 +105,18 @@ class Drive:
             self.params.update(MV='1', C1='0')
             self.move_end = time.time() + 1
             return b'>'
-        m = re.fullmatch(r'(?i)PR\s+(\w+)', cmd)
-        if m and m.group(1).upper() in self.params:
-            return (self.params[m.group(1).upper()] + '\r\n>').encode('latin-1')
+        m = re.fullmatch(r'(?i)(MA|MR|SL)\s+(-?[\d.]+)', cmd)
+        if m:
+            self.pos, speed = float(self.params['P']), float(m.group(2))
+            self.target = speed + self.pos * (m.group(1).upper() == 'MR') if m.group(1).upper() != 'SL' else None
+            if self.target is not None:
+                speed = float(self.params['VM']) * ((self.target > self.pos) - (self.target < self.pos))
+            self.params.update(V='%g' % speed, MV=str(int(speed != 0)), MP=str(int(self.target is not None)))
+            return b'>'
+        m = re.fullmatch(r'(?i)PR\s+((?:"[^"]*"|\w+)(?:\s*,\s*(?:"[^"]*"|\w+))*)', cmd)
+        items = re.findall(r'"[^"]*"|\w+', m.group(1)) if m else []
+        if items and all(i[0] == '"' or i.upper() in self.params for i in items):
+            return (''.join(i[1:-1] if i[0] == '"' else self.params[i.upper()] for i in items) + '\r\n>').encode('latin-1')
         m = re.fullmatch(r'(\w+)\s*=\s*(.+)', cmd)
         if m and m.group(1).upper() in self.params:
             self.params[m.group(1).upper()] = m.group(2).strip()
@@ -114,6 +125,16 @@ class Drive:
             return b'>'
         self.params['ER'] = '1'
         return b'?'
+
+    def motion(self):
+        """Brings P, V, MV, MP and VC up to now: a move (MA/MR) runs at VM to its target, a slew (SL) at its speed."""
+        now, v = time.time(), float(self.params['V'])
+        self.pos, self.moved = self.pos + v * (now - self.moved), now
+        stop = self.target is not None and (self.target - self.pos) * v <= 0
+        if stop:
+            self.pos, self.target, v = self.target, None, 0
+        if v or stop:
+            self.params.update(P='%d' % round(self.pos), V='%g' % v, MV=str(int(v != 0)), MP=str(int(self.target is not None)))
 
     def record(self, rec):
         """One firmware S-record: count and checksum checked; S0 names the version, S7-S9 end the transfer."""

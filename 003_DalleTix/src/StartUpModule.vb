@@ -188,12 +188,12 @@ Public Module StartUpModule
         Public Description As String
     End Structure
 
-    Public Class ERROR_LOG
+    Public Structure ERROR_LOG
         Public Er As Integer
-        Public ErrCode As String = ""
+        Public ErrCode As String
         Public ErrLine As Integer
-        Public ErrMsg As String = ""
-    End Class
+        Public ErrMsg As String
+    End Structure
 
     Public Structure MCode_VAR
         Public CODE As String

@@ -334,14 +334,14 @@ Partial Public Class frmSimulator
                     'the Response.  They are used to determine when a change ocurs.
 
                     With CTLe(iSimActDoc)
-                        ' The editor variables are written from CV, not from the reply held in
-                        ' OMD.
+                        ' The flags are written from CV, the state the poll waited for; position,
+                        ' velocity and error from the drive's reply held in OMD.
                         .strReadSet_Var(False, "vc", Format(CV.VC, "0"), True, "", "")   'update vc
                         .strReadSet_Var(False, "mv", Format(CV.MV, "0"), True, "", "")   'update mv
                         .strReadSet_Var(False, "mp", Format(CV.MP, "0"), True, "", "")   'update mp
-                        .strReadSet_Var(False, "p", Format(CV.POS, "0"), True, "", "")   'update p
-                        .strReadSet_Var(False, "v", Format(CV.VEL, "0"), True, "", "")   'update v
-                        .strReadSet_Var(False, "er", Format(CV.ER, "0"), True, "", "")   'update er
+                        .strReadSet_Var(False, "p", Format(OMD.POS, "0"), True, "", "")   'update p
+                        .strReadSet_Var(False, "v", Format(OMD.VEL, "0"), True, "", "")   'update v
+                        .strReadSet_Var(False, "er", Format(OMD.ER, "0"), True, "", "")   'update er
                         strMD = .strReadSet_Var(True, "md", "", True, "", "").ToLower
 
                         'for runprogram motion display in drive mode (pc - your on pace)
@@ -351,8 +351,9 @@ Partial Public Class frmSimulator
                             bMoving = CV.MV
                         End If
 
-                        lCurVel = CV.VEL
-                        lCurPos = CV.POS
+                        lCurVel = OMD.VEL
+                        lCurPos = OMD.POS
+                        txtPosition.Text = lCurPos.ToString : txtVelocity.Text = lCurVel.ToString
                         Process_Outputs()
 
                     End With
@@ -678,12 +679,16 @@ Partial Public Class frmSimulator
                 tsbtnErrorLog.Enabled = False
             Else
                 ' Input mode 5 is kept only while the motor is checked. Unchecking it and
-                ' Stop_Simulator both set 1.
+                ' Stop_Simulator both set 1. SIM is unchecked first, as SIM unchecks DRV; the lines
+                ' after it restore what its handler disables.
+                tsbtnSimulator.Checked = False
                 NT(iActiveCom).CTLt.iInputMode = 5
                 Init_Result_Window(False)
                 gbProgramControl.Text = "Drive Results"
                 pnlPgmDisplay.Visible = True
                 tsbtnErrorLog.Enabled = True
+                tscboSelectProgram.Enabled = True : tsbtnRun.Enabled = True : tsbtnStepInto.Enabled = True
+                lblPosition.Visible = True : lblVelocity.Visible = True
             End If
         Else
             If NT(iActiveCom) IsNot Nothing Then NT(iActiveCom).CTLt.iInputMode = 1

@@ -24,6 +24,7 @@ Public Class SimulatorTests
     Public Sub Dispose() Implements IDisposable.Dispose
         If F IsNot Nothing AndAlso Not F.IsDisposed Then F.Close()
         watcher.Dispose()
+        TerminalTests.StopDrive()
     End Sub
 
     'Message boxes are read and answered OK; a watch dialog takes the value the test set in strAnswer
@@ -44,13 +45,15 @@ Public Class SimulatorTests
         Next
     End Sub
 
+    Private bDrive As Boolean           'a terminal on the stand-in drive (TerminalTests.StartDrive) opens first
+
     'Starts the program with an editor holding the lines as file strName (its extension gives the
     'drive: .ixt LMDxM, .axt MAI, .mxt MDI); with no lines, with no editor
     Private Sub Start(strName As String, ParamArray lines() As String)
         Dim strFile As String = Path.Combine(dir, strName)
         If lines.Length > 0 Then File.WriteAllLines(strFile, lines)
         File.WriteAllText(Path.Combine(Path.GetDirectoryName(GetType(frmDalleTix).Assembly.Location), "DalleTix.ltmx"),
-            "<VALNOTRA_Terminal><Setup DocCt=""" & Math.Min(lines.Length, 1) & """/>" & If(lines.Length > 0, "<Doc_1 Name=""" & strFile & """ Device=""" &
+            "<VALNOTRA_Terminal><Setup CommCt=""" & -CInt(bDrive) & """ DocCt=""" & Math.Min(lines.Length, 1) & """/><Comm_1 Port=""7""/>" & If(lines.Length > 0, "<Doc_1 Name=""" & strFile & """ Device=""" &
             {"", ".ixt", "", "", "", ".axt", ".mxt"}.ToList.IndexOf(Path.GetExtension(strName)) & """/>", "") & "</VALNOTRA_Terminal>")
         F = MyProject.Forms.frmDalleTix
         F.Show()
@@ -273,6 +276,24 @@ Public Class SimulatorTests
         strAnswer = "0"
         Raise(S.lvWatchList, "OnDoubleClick", EventArgs.Empty)  '"I5=0" reads the analog box
         Assert.Equal("512", CTLe(1).strReadSet_Var(True, "I5"))
+    End Sub
+
+    <Fact>
+    Public Sub DrvModeSendsTheLinesToTheDriveAndReadsItsMotionBack()
+        TerminalTests.StartDrive()
+        bDrive = True
+        Start("d.ixt", "LB GO", "VM = 20000", "MR 4000", "H", "SL -5000", "H 200", "SL 0", "E", "")
+        Open(1)
+        S.cboGraphType.SelectedIndex = 1                        'velocity against position
+        S.tsbtnMotor.PerformClick()                             'DRV (its button is hidden in the designer)
+        S.tsbtnRun.PerformClick()
+        WaitFor(Function() CTLe(1).bPgmStopped)
+        Dim Pts = S.Chart1.Series.Cast(Of DataVisualization.Charting.Series).SelectMany(Function(Sr) Sr.Points)
+        Assert.Contains(Pts, Function(P) P.XValue > 0 And P.XValue < 4000 And P.YValues(0) = 20000)  'polled on the way
+        Dim iPos As Integer = CInt(S.txtPosition.Text)
+        Assert.InRange(iPos, 1, 3000)                           'and back a while
+        Assert.Equal({CStr(iPos), "0"}, {CTLe(1).strReadSet_Var(True, "p"), S.txtVelocity.Text})
+        Assert.Contains(vbLf & iPos & vbCr, NT(1).CTLt.strQuery("PR P", 2000))
     End Sub
 
     <Fact>

@@ -11,12 +11,12 @@ Imports DalleTix.My
 Public Class TerminalTests
     Implements IDisposable
     Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "dalletix_term")
-    Private ReadOnly appDir As String = Path.GetDirectoryName(GetType(frmDalleTix).Assembly.Location)
+    Private Shared ReadOnly appDir As String = Path.GetDirectoryName(GetType(frmDalleTix).Assembly.Location)
     Private ReadOnly msgs As New List(Of String)
     Private ReadOnly seen As New List(Of String)        'types of the dialogs that showed
     Private act As Action(Of Form)                       'answers any other dialog
     Private strFileAnswer As String = ""                 'typed into the next file dialog
-    Private socat As Process
+    Private Shared socat As Process
     Private F As frmDalleTix
     Private bBusy As Boolean
     Private WithEvents watcher As New Timer With {.Interval = 50}
@@ -61,7 +61,7 @@ Public Class TerminalTests
     End Sub
 
     'The stand-in drive at its baud rate, on ./COM7 beside the program and on TCP 127.0.0.1:503
-    Private Sub StartDrive(Optional baud As Integer = 9600)
+    Friend Shared Sub StartDrive(Optional baud As Integer = 9600)
         Dim stub = Path.GetFullPath(Path.Combine(appDir, "../../../stubs/mdrive.py"))
         File.Delete(Path.Combine(appDir, "COM7"))
         socat = Process.Start(New ProcessStartInfo("socat", "pty,link=COM7,raw,echo=0 EXEC:""python3 " & stub & " --tty COM7 --baud " & baud & " --tcp 127.0.0.1""") With {.UseShellExecute = False, .WorkingDirectory = appDir, .RedirectStandardError = True})
@@ -71,18 +71,18 @@ Public Class TerminalTests
         Assert.True(Wait(Function() File.Exists(Path.Combine(appDir, "COM7")) And bListening, 300000))
     End Sub
 
-    Private Sub Signal(sig As String)
+    Private Shared Sub Signal(sig As String)
         Process.Start("kill", "-" & sig & " " & socat.Id).WaitForExit()
     End Sub
 
-    Private Sub StopDrive()
+    Friend Shared Sub StopDrive()
         If socat Is Nothing OrElse socat.HasExited Then Exit Sub
         Signal("CONT")
         Signal("TERM")
         socat.WaitForExit()
     End Sub
 
-    Private Function Wait(cond As Func(Of Boolean), Optional ms As Integer = 5000) As Boolean
+    Private Shared Function Wait(cond As Func(Of Boolean), Optional ms As Integer = 5000) As Boolean
         Dim sw = Stopwatch.StartNew()
         Do Until cond()
             If sw.ElapsedMilliseconds > ms Then Return False
