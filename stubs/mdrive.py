@@ -11,7 +11,8 @@ It plays one drive on stdin/stdout; socat puts it on a pseudo-terminal linked to
 --index N    the count from the start of a home-to-index move (HI) to the index mark (default 30000)
 Command language: one command per line ending in CR. The drive echoes what it receives; after the CR it answers
 CR LF, then for `PR <name>` the stored value and CR LF, then the prompt ">". `<name>=<value>` stores the value.
-`PG <addr>` starts storing program lines, `PG` alone ends it; `CP` clears the program, `L` lists it line by line,
+`PR a,",",b` prints a list of names and quoted texts. `MA <pos>`/`MR <dist>` move at VM, `SL <vel>` slews; P, V, MV
+and MP follow in time. `PG <addr>` starts storing program lines, `PG` alone ends it; `CP` clears the program, `L` lists it line by line,
 `S` saves it. `HI <type>`/`HM <type>` move to the index while the drive is enabled (DE=1): MV reads 1 for one
 second, then C1 holds the index count. `UG` takes firmware as S-records, one per line, each answered with the
 prompt; a bad record answers "?"; the end record (S7/S8/S9) ends the transfer and VR takes the S0 header's text.
