@@ -17,7 +17,7 @@ Public Class SimulatorTests
 
     Public Sub New()
         Directory.CreateDirectory(dir)
-        bDisposing = False : iActiveDoc = 0 : iSimActDoc = 0 : ActiveWindow = New ACTIVEWIN      'as in a fresh process
+        bDisposing = False : iActiveDoc = 0 : iSimActDoc = 0 : iActiveCom = 0 : ActiveWindow = New ACTIVEWIN      'as in a fresh process
         watcher.Start()
     End Sub
 
