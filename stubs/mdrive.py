@@ -12,8 +12,8 @@ It plays one drive on stdin/stdout; socat puts it on a pseudo-terminal linked to
 Command language: one command per line ending in CR. The drive echoes what it receives; after the CR it answers
 CR LF, then for `PR <name>` the stored value and CR LF, then the prompt ">". `<name>=<value>` stores the value
 (of `a <op> b` too, whole numbers and names with + - * / % & | ^ !). `PR "text", <name>, ...` prints the items
-joined; `VA <name> [= <value>]` makes a user variable; `MA`/`MR <n>` set the position P, `SL <n>` the velocity V.
-`PG <addr>` starts storing program lines, `PG` alone ends it; `CP` clears the program, `L` lists it line by line,
+joined; `VA <name> [= <value>]` makes a user variable. `MA <pos>`/`MR <dist>` move at VM, `SL <vel>` slews; P, V, MV
+and MP follow in time. `PG <addr>` starts storing program lines, `PG` alone ends it; `CP` clears the program, `L` lists it line by line,
 `S` saves it. `HI <type>`/`HM <type>` move to the index while the drive is enabled (DE=1): MV reads 1 for one
 second, then C1 holds the index count. `UG` takes firmware as S-records, one per line, each answered with the
 prompt; a bad record answers "?"; the end record (S7/S8/S9) ends the transfer and VR takes the S0 header's text.
@@ -48,6 +48,7 @@ class Drive:
         self.line = b''
         self.index, self.tty, self.ttyfd = index, tty, None
         self.program, self.pgm, self.upgrade, self.move_end = [], False, False, 0
+        self.pos, self.target, self.moved = 0.0, None, time.time()
         self.lock = threading.Lock()
 
     def rate_ok(self):
@@ -88,6 +89,7 @@ class Drive:
             self.move_end = 0
             self.params.update(MV='0', C1=str(self.index), P=str(self.index))
         word = cmd.split(' ')[0].upper()
+        self.motion()
         if self.pgm:
             self.program.append(cmd)
             self.pgm = cmd.upper() != 'PG'
@@ -106,10 +108,13 @@ class Drive:
             self.params.update(MV='1', C1='0')
             self.move_end = time.time() + 1
             return b'>'
-        m = re.fullmatch(r'(?i)(MA|MR|SL)\s+(-?\d+)(,\s*1)?', cmd)
+        m = re.fullmatch(r'(?i)(MA|MR|SL)\s+(-?[\d.]+)(,\s*1)?', cmd)
         if m:
-            key = 'V' if word == 'SL' else 'P'
-            self.params[key] = str(int(m.group(2)) + (int(self.params['P']) if word == 'MR' else 0))
+            self.pos, speed = float(self.params['P']), float(m.group(2))
+            self.target = speed + self.pos * (m.group(1).upper() == 'MR') if m.group(1).upper() != 'SL' else None
+            if self.target is not None:
+                speed = float(self.params['VM']) * ((self.target > self.pos) - (self.target < self.pos))
+            self.params.update(V='%g' % speed, MV=str(int(speed != 0)), MP=str(int(self.target is not None)))
             return b'>'
         m = re.fullmatch(r'(?i)VA\s+([A-Z]\w*)(\s*=\s*(-?\d+))?', cmd)
         if m and m.group(1).upper() not in self.params:
@@ -137,6 +142,16 @@ class Drive:
         a, b = int(ops[0]), int(ops[-1])
         return str({'+': a + b, '-': a - b, '*': a * b, '/': int(a / b) if b else a, '%': a % b if b else a, '&': a & b,
                     '|': a | b, '^': a ^ b, '!': a & ~b}.get(m.group(2), a))
+
+    def motion(self):
+        """Brings P, V, MV, MP and VC up to now: a move (MA/MR) runs at VM to its target, a slew (SL) at its speed."""
+        now, v = time.time(), float(self.params['V'])
+        self.pos, self.moved = self.pos + v * (now - self.moved), now
+        stop = self.target is not None and (self.target - self.pos) * v <= 0
+        if stop:
+            self.pos, self.target, v = self.target, None, 0
+        if v or stop:
+            self.params.update(P='%d' % round(self.pos), V='%g' % v, MV=str(int(v != 0)), MP=str(int(self.target is not None)))
 
     def record(self, rec):
         """One firmware S-record: count and checksum checked; S0 names the version, S7-S9 end the transfer."""

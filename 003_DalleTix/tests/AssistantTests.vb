@@ -19,7 +19,7 @@ Public Class AssistantTests
     Public Sub New()
         If Directory.Exists(dir) Then Directory.Delete(dir, True)
         Directory.CreateDirectory(dir)
-        bDisposing = False : iActiveDoc = 0 : AssistantTypes = New ASSISTANT
+        bDisposing = False : iActiveDoc = 0 : iActiveCom = 0 : ActiveWindow = New ACTIVEWIN : AssistantTypes = New ASSISTANT     'as in a fresh process
         watcher.Start()
     End Sub
 
