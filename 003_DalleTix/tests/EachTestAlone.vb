@@ -13,7 +13,10 @@ Public Class EachTestAloneAttribute
 
     Public Overrides Sub Before(methodUnderTest As Reflection.MethodInfo)
         For Each f As Form In LeftOpen
-            f.Dispose()
+            Try
+                f.Dispose()
+            Catch ex As Exception       'its handlers may look for what its test has closed already
+            End Try
         Next
         LeftOpen.Clear()
         GC.Collect()
