@@ -16,12 +16,20 @@ Namespace Global.RTBExVB
             Return iAt
         End Function
 
+        'The page is laid out in hundredths of an inch; Mono's printer graphics draw text in points (1/72 inch)
+        'whatever their PageUnit says (lines, images and a preview keep it), so there text is placed in points
+        Public Shared ReadOnly fTextUnit As Single = If(Type.GetType("Mono.Runtime") Is Nothing, 1.0F, 0.72F)
+
+        'Where text must go to fill the rectangle rc of a page that doc prints or previews
+        Public Shared Function TextRect(ByVal rc As Rectangle, ByVal doc As PrintDocument) As RectangleF
+            Dim f As Single = If(doc.PrintController.IsPreview, 1.0F, fTextUnit)
+            Return New RectangleF(rc.X * f, rc.Y * f, rc.Width * f, rc.Height * f)
+        End Function
+
         'Draws the lines from iCharFrom that fit on the page (unless bMeasureOnly) and returns the
         'index of the first character that did not fit
         Public Function FormatRange(ByVal bMeasureOnly As Boolean, ByVal e As PrintPageEventArgs, ByVal iCharFrom As Integer, ByVal iCharTo As Integer) As Integer
-            'The page is laid out in hundredths of an inch; Mono's printer graphics draw in points
-            '(1/72 inch) whatever their PageUnit says, so there it is scaled to points
-            Dim fUnit As Single = If(Type.GetType("Mono.Runtime") Is Nothing, 1.0F, 0.72F)
+            Dim fUnit As Single = fTextUnit
             Dim rcPage As RectangleF = New RectangleF(e.MarginBounds.X * fUnit, e.MarginBounds.Y * fUnit, e.MarginBounds.Width * fUnit, e.MarginBounds.Height * fUnit)
             Dim fLineHt As Single = Me.Font.GetHeight(e.Graphics) * fUnit
             Dim fY As Single = rcPage.Top

@@ -206,6 +206,7 @@ Partial Public Class frmDalleTix
         printpreview.Height = Me.Height
         printpreview.Width = Me.Width
         printpreview.ShowDialog(Me)
+        PrintDocument1.PrintController = New Printing.StandardPrintController    'Mono's preview leaves its controller on the document, and the next print or preview would go to it
 
     End Sub
 
@@ -228,11 +229,11 @@ Partial Public Class frmDalleTix
 
                 pages = New Dictionary(Of Integer, pageDetails)
 
-                'get the width/height of the page
+                'get the width/height of the page (its Bounds: Mono leaves PrintableArea empty)
 
-                formWidth = CInt(PrintDocument1.DefaultPageSettings.PrintableArea.Width) - 40 'give left a margin 
+                formWidth = CInt(PrintDocument1.DefaultPageSettings.Bounds.Width) - 40 'give left a margin 
 
-                formHeight = CInt(PrintDocument1.DefaultPageSettings.PrintableArea.Height) - 100 'and the top
+                formHeight = CInt(PrintDocument1.DefaultPageSettings.Bounds.Height) - 100 'and the top
 
 
                 Dim num As Integer = 0
@@ -399,6 +400,7 @@ Partial Public Class frmDalleTix
                 Dim format As New StringFormat
                 format.Alignment = StringAlignment.Center
                 format.LineAlignment = StringAlignment.Center
+                format.FormatFlags = StringFormatFlags.NoClip  'Mono's printer graphics clip text drawn into a rectangle wrongly
 
                 Dim rect As Rectangle
 
@@ -427,7 +429,7 @@ Partial Public Class frmDalleTix
                         e.Graphics.DrawRectangle(Pens.Black, rect)
                         'draw the text
                         e.Graphics.DrawString(.Columns(j).HeaderCell.Value.ToString,
-                            .Font, Brushes.Black, rect, format)
+                            .Font, Brushes.Black, RichTextBoxEx.TextRect(rect, PrintDocument1), format)
 
                         'increment the x
                         xOffset += .Columns(j).Width 'increase the row offset...
@@ -451,7 +453,7 @@ Partial Public Class frmDalleTix
                             e.Graphics.DrawRectangle(Pens.Black, rect)
                             'draw the text
                             e.Graphics.DrawString(frmRamViewer.dgRamViewer.Item(j, k).Value.ToString(),
-                                .Font, Brushes.Black, rect, format)
+                                .Font, Brushes.Black, RichTextBoxEx.TextRect(rect, PrintDocument1), format)
 
                             'increment the x
                             xOffset += .Columns(j).Width 'increase the row offset...
@@ -504,8 +506,8 @@ Partial Public Class frmDalleTix
     Private Sub PrintDocument1_EndPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles _
             PrintDocument1.EndPrint
 
-        ' Called for every print job, including RAM Viewer prints, after the last page.
-        CTLe(iActiveDoc).rtbEditor.FormatRangeDone()
+        ' Called for every print job, including RAM Viewer prints, after the last page; with no editor open there is none to end.
+        If CTLe(iActiveDoc) IsNot Nothing Then CTLe(iActiveDoc).rtbEditor.FormatRangeDone()
 
         ' Menu handlers set these flags just before printing or previewing. Clearing them here
         ' keeps a RAM Viewer print from affecting the next ordinary print.
