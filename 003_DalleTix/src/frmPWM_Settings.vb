@@ -33,8 +33,9 @@ Public Class frmPWM_Settings
 
     'Shows the values the drive holds; False when it does not answer
     Private Function Read_PWM() As Boolean
-        Dim strFreq As String = strDrive_Answer("PR PWMF"), strDuty As String = strDrive_Answer("PR PWMD")
-        If strFreq Is Nothing Or strDuty Is Nothing Then Return False
+        Dim strFreq As String = strDrive_Answer("PR PWMF")
+        Dim strDuty As String = If(strFreq Is Nothing, Nothing, strDrive_Answer("PR PWMD"))
+        If strDuty Is Nothing Then Return False
         nudFreq.Value = Val(strFreq)
         nudDuty.Value = Val(strDuty)
         Return True

@@ -43,7 +43,7 @@ Public Class frmRamViewer
             Dim strBytes() As String = Split(strDrive_Answer("RM " & iAddr) & "", " ")
             If strBytes.Length <> 16 Then
                 MDMsgBox("No answer from the drive for address " & Hex(iAddr).PadLeft(4, "0"c), MsgBoxStyle.Exclamation, "Ram Viewer", False, "")
-                If iAddr = 0 Then Me.Close() 'nothing to show or print
+                If iAddr = 0 Then BeginInvoke(New MethodInvoker(AddressOf Close)) 'nothing to show or print (once shown: Mono keeps a form closed in Load open)
                 Exit For
             End If
             dgRamViewer.Rows.Add({CObj(Hex(iAddr).PadLeft(4, "0"c))}.Concat(strBytes).ToArray)

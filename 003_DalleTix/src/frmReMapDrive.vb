@@ -5,17 +5,17 @@
 ''' </summary>
 Public Class frmReMapDrive
     Inherits Form
-    Friend cboMap As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Bounds = New Rectangle(12, 12, 220, 21)}
-    Friend WithEvents btnRemap As New Button With {.Text = "Remap", .Bounds = New Rectangle(76, 72, 75, 23)}
-    Friend btnClose As New Button With {.Text = "Close", .DialogResult = DialogResult.Cancel, .Bounds = New Rectangle(157, 72, 75, 23)}
-    Friend lblDrive As New Label With {.Bounds = New Rectangle(12, 44, 220, 18)}
+    Friend cboMap As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Bounds = New Rectangle(12, 12, 276, 21)}
+    Friend WithEvents btnRemap As New Button With {.Text = "Remap", .Bounds = New Rectangle(132, 72, 75, 23)}
+    Friend btnClose As New Button With {.Text = "Close", .DialogResult = DialogResult.Cancel, .Bounds = New Rectangle(213, 72, 75, 23)}
+    Friend lblDrive As New Label With {.Bounds = New Rectangle(12, 44, 276, 18)}
 
     Public Sub New()
         Text = "Encoder Remap Utility"
         FormBorderStyle = FormBorderStyle.FixedDialog
         MaximizeBox = False : MinimizeBox = False : ShowInTaskbar = False
         StartPosition = FormStartPosition.CenterParent
-        ClientSize = New Size(244, 107)
+        ClientSize = New Size(300, 107)
         cboMap.Items.AddRange({"Channels A, B as wired", "Channels A, B swapped"})
         Controls.AddRange(New Control() {cboMap, lblDrive, btnRemap, btnClose})
         CancelButton = btnClose
