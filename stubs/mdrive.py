@@ -15,6 +15,7 @@ CR LF, then for `PR <name>` the stored value and CR LF, then the prompt ">". `<n
 `S` saves it. `HI <type>`/`HM <type>` move to the index while the drive is enabled (DE=1): MV reads 1 for one
 second, then C1 holds the index count. `UG` takes firmware as S-records, one per line, each answered with the
 prompt; a bad record answers "?"; the end record (S7/S8/S9) ends the transfer and VR takes the S0 header's text.
+`RM <addr>` answers in hex the 16 bytes of memory from addr on (program lines ending in CR, then zeros; 1024 bytes).
 Ctrl-C resets the line and the modes. Anything else, or an unknown name, answers "?" in place of the prompt and
 sets the error code ER to 1.
 """
@@ -32,7 +33,7 @@ START = dict(
     MM=2, EM=0, BD=96, DN='!', PY=0, QD=0, CE=0, CK=0, DG=0, ES=0, RC=25, HC=5, HT=500, MSEL=256, DE=1,
     A=1000000, D=1000000, MT=5, VI=400, VM=768000, SL=0, VF=0, FE=100, FM=0, CM=0, CI=0, ID=0, DD=0, SD=0,
     EA=0, IA=0, AO=0, SP=0, WT=0, AS=0, EL=512, CB=0, LD=0, LG=0, MU=51200, MF=0, TQ=1, SS=0, LT=0,
-    AF=0, AC=0, AD=0, AA=0, AM=0, EE=0, MS=256, C1=0, C2=0, FS=0, P=0,
+    AF=0, AC=0, AD=0, AA=0, AM=0, EE=0, MS=256, C1=0, C2=0, FS=0, P=0, PWMF=20, PWMD=80, EMAP=0,
     V=0, MV=0, VC=0, LL=0, LR=0, ST=0, T=25, AI=0, AV=0, BV=24, VT=0, ER=0, VR='1.000', HV='1.0', BT='1.00')
 BAUDS = {'48': 4800, '96': 9600, '19': 19200, '38': 38400, '11': 115200}
 SPEEDS = {termios.B4800: 4800, termios.B9600: 9600, termios.B19200: 19200, termios.B38400: 38400,
@@ -103,6 +104,10 @@ class Drive:
             self.params.update(MV='1', C1='0')
             self.move_end = time.time() + 1
             return b'>'
+        m = re.fullmatch(r'(?i)RM\s+(\d+)', cmd)
+        if m and int(m.group(1)) < 1024:
+            ram = ''.join(l + '\r' for l in self.program).encode('latin-1').ljust(1024, b'\0')
+            return (ram[int(m.group(1)):][:16].hex(' ').upper() + '\r\n>').encode('latin-1')
         m = re.fullmatch(r'(?i)PR\s+(\w+)', cmd)
         if m and m.group(1).upper() in self.params:
             return (self.params[m.group(1).upper()] + '\r\n>').encode('latin-1')

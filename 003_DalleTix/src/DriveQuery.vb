@@ -7,7 +7,7 @@ Module DriveQuery
     '("" for a setting), or Nothing when no terminal is open or the drive answered "?" or not at all
     Friend Function strDrive_Answer(ByVal strCmd As String) As String
         If iActiveCom < 1 OrElse iActiveCom > iComm_Ct OrElse NT(iActiveCom) Is Nothing Then Return Nothing
-        Dim strAnswer As String = ""
+        Dim strAnswer As String = NT(iActiveCom).CTLt.strQuery(strCmd, 1000)
         If Not strAnswer.EndsWith(">") Then Return Nothing
         Return Mid(strAnswer, InStr(strAnswer, vbLf) + 1).TrimEnd(">"c).Trim
     End Function
