@@ -12,12 +12,12 @@ Public Class TerminalTests
     Implements IDisposable
     Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "dalletix_term")
     Private ReadOnly appDir As String = Path.GetDirectoryName(GetType(frmDalleTix).Assembly.Location)
-    Private ReadOnly msgs As New List(Of String)
+    Friend ReadOnly msgs As New List(Of String)
     Private ReadOnly seen As New List(Of String)        'types of the dialogs that showed
-    Private act As Action(Of Form)                       'answers any other dialog
+    Friend act As Action(Of Form)                       'answers any other dialog
     Private strFileAnswer As String = ""                 'typed into the next file dialog
     Private socat As Process
-    Private F As frmDalleTix
+    Friend F As frmDalleTix
     Private bBusy As Boolean
     Private WithEvents watcher As New Timer With {.Interval = 50}
     Private Const NP As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
@@ -61,17 +61,17 @@ Public Class TerminalTests
     End Sub
 
     'The stand-in drive at its baud rate, on ./COM7 beside the program and on TCP 127.0.0.1:503
-    Private Sub StartDrive(Optional baud As Integer = 9600)
+    Friend Sub StartDrive(Optional baud As Integer = 9600, Optional strTCP As String = " --tcp 127.0.0.1")
         Dim stub = Path.GetFullPath(Path.Combine(appDir, "../../../stubs/mdrive.py"))
         File.Delete(Path.Combine(appDir, "COM7"))
-        socat = Process.Start(New ProcessStartInfo("socat", "pty,link=COM7,raw,echo=0 EXEC:""python3 " & stub & " --tty COM7 --baud " & baud & " --tcp 127.0.0.1""") With {.UseShellExecute = False, .WorkingDirectory = appDir, .RedirectStandardError = True})
+        socat = Process.Start(New ProcessStartInfo("socat", "pty,link=COM7,raw,echo=0 EXEC:""python3 " & stub & " --tty COM7 --baud " & baud & strTCP & """") With {.UseShellExecute = False, .WorkingDirectory = appDir, .RedirectStandardError = True})
         Dim bListening As Boolean       'port 503 may be another run's stand-in's for a while
         AddHandler socat.ErrorDataReceived, Sub(o, e) bListening = bListening OrElse (e.Data & "").Contains("listening")
         socat.BeginErrorReadLine()
-        Assert.True(Wait(Function() File.Exists(Path.Combine(appDir, "COM7")) And bListening, 300000))
+        Assert.True(Wait(Function() File.Exists(Path.Combine(appDir, "COM7")) And (bListening Or strTCP = ""), 300000))
     End Sub
 
-    Private Sub Signal(sig As String)
+    Friend Sub Signal(sig As String)
         Process.Start("kill", "-" & sig & " " & socat.Id).WaitForExit()
     End Sub
 
@@ -82,7 +82,7 @@ Public Class TerminalTests
         socat.WaitForExit()
     End Sub
 
-    Private Function Wait(cond As Func(Of Boolean), Optional ms As Integer = 5000) As Boolean
+    Friend Function Wait(cond As Func(Of Boolean), Optional ms As Integer = 5000) As Boolean
         Dim sw = Stopwatch.StartNew()
         Do Until cond()
             If sw.ElapsedMilliseconds > ms Then Return False
@@ -94,7 +94,7 @@ Public Class TerminalTests
 
     'Writes the settings file with terminals (attributes of Comm_1..n; the template Comm_0 is on COM7) and
     'programs, then starts the main window
-    Private Sub Start(terms() As String, ParamArray docs() As String)
+    Friend Sub Start(terms() As String, ParamArray docs() As String)
         Dim bWrite = terms IsNot Nothing
         terms = If(terms, {})
         Dim x = "<VALNOTRA_Terminal><Setup CommCt=""" & terms.Length & """ DocCt=""" & docs.Length & """ LastDirectory=""" & dir & """/><Comm_0 Port=""7""/>" &
@@ -112,7 +112,7 @@ Public Class TerminalTests
     End Sub
 
     'A mouse click on a menu item or button (these handlers answer MouseUp)
-    Private Sub Click(o As Object, Optional button As MouseButtons = MouseButtons.Left)
+    Friend Sub Click(o As Object, Optional button As MouseButtons = MouseButtons.Left)
         Raise(o, "OnMouseUp", New MouseEventArgs(button, 1, 0, 0, 0))
     End Sub
 
@@ -124,7 +124,7 @@ Public Class TerminalTests
     End Sub
 
     'Types a command and waits for the drive's prompt on the screen
-    Private Function Cmd(iCom As Integer, s As String) As String
+    Friend Function Cmd(iCom As Integer, s As String) As String
         Dim iStart = NT(iCom).CTLt.vellenoComm.ctlText.Length
         Type(iCom, s & vbCr)
         Wait(Function() NT(iCom).CTLt.vellenoComm.ctlText.Length > iStart + s.Length AndAlso "?>".Contains(NT(iCom).CTLt.vellenoComm.ctlText.Last), 2000)
