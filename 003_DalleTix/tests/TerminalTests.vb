@@ -14,7 +14,7 @@ Public Class TerminalTests
     Private ReadOnly appDir As String = Path.GetDirectoryName(GetType(frmDalleTix).Assembly.Location)
     Friend ReadOnly msgs As New List(Of String)
     Private ReadOnly seen As New List(Of String)        'types of the dialogs that showed
-    Friend act As Action(Of Form)                       'answers any other dialog
+    Friend act As Action(Of Form)                        'answers any other dialog
     Private strFileAnswer As String = ""                 'typed into the next file dialog
     Private socat As Process
     Friend F As frmDalleTix
