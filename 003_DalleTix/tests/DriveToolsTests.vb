@@ -14,7 +14,7 @@ Public Class DriveToolsTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         T.Dispose()
-        bFactory = False
+        bFactory = False : iActiveCom = 0        'as other tests expect: no terminal
     End Sub
 
     'The program in factory mode with one terminal on the stand-in drive of the given type
