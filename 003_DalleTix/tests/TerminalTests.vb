@@ -12,7 +12,7 @@ Public Class TerminalTests
     Implements IDisposable
     Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "dalletix_term")
     Private Shared ReadOnly appDir As String = Path.GetDirectoryName(GetType(frmDalleTix).Assembly.Location)
-    Private ReadOnly msgs As New List(Of String)
+    Friend ReadOnly msgs As New List(Of String)
     Private ReadOnly seen As New List(Of String)        'types of the dialogs that showed
     Friend act As Action(Of Form)                        'answers any other dialog
     Private strFileAnswer As String = ""                 'typed into the next file dialog
@@ -61,17 +61,17 @@ Public Class TerminalTests
     End Sub
 
     'The stand-in drive at its baud rate, on ./COM7 beside the program and on TCP 127.0.0.1:503
-    Friend Shared Sub StartDrive(Optional baud As Integer = 9600)
+    Friend Shared Sub StartDrive(Optional baud As Integer = 9600, Optional strTCP As String = " --tcp 127.0.0.1")
         Dim stub = Path.GetFullPath(Path.Combine(appDir, "../../../stubs/mdrive.py"))
         File.Delete(Path.Combine(appDir, "COM7"))
-        socat = Process.Start(New ProcessStartInfo("socat", "pty,link=COM7,raw,echo=0 EXEC:""python3 " & stub & " --tty COM7 --baud " & baud & " --tcp 127.0.0.1""") With {.UseShellExecute = False, .WorkingDirectory = appDir, .RedirectStandardError = True})
+        socat = Process.Start(New ProcessStartInfo("socat", "pty,link=COM7,raw,echo=0 EXEC:""python3 " & stub & " --tty COM7 --baud " & baud & strTCP & """") With {.UseShellExecute = False, .WorkingDirectory = appDir, .RedirectStandardError = True})
         Dim bListening As Boolean       'port 503 may be another run's stand-in's for a while
         AddHandler socat.ErrorDataReceived, Sub(o, e) bListening = bListening OrElse (e.Data & "").Contains("listening")
         socat.BeginErrorReadLine()
-        Assert.True(Wait(Function() File.Exists(Path.Combine(appDir, "COM7")) And bListening, 300000))
+        Assert.True(Wait(Function() File.Exists(Path.Combine(appDir, "COM7")) And (bListening Or strTCP = ""), 300000))
     End Sub
 
-    Private Shared Sub Signal(sig As String)
+    Friend Shared Sub Signal(sig As String)
         Process.Start("kill", "-" & sig & " " & socat.Id).WaitForExit()
     End Sub
 
@@ -112,7 +112,7 @@ Public Class TerminalTests
     End Sub
 
     'A mouse click on a menu item or button (these handlers answer MouseUp)
-    Private Sub Click(o As Object, Optional button As MouseButtons = MouseButtons.Left)
+    Friend Sub Click(o As Object, Optional button As MouseButtons = MouseButtons.Left)
         Raise(o, "OnMouseUp", New MouseEventArgs(button, 1, 0, 0, 0))
     End Sub
 
