@@ -761,6 +761,16 @@ Public Module StartUpModule
         Return False
     End Function
 
+    'Emits an assistant dialog's lines through MakeLoad_Cmd: its label (LB) first when it has one, then
+    'the lines, the comment with the first of them
+    Public Sub MakeLoad_Lines(ByVal strLabel As String, ByVal strLines As IEnumerable(Of String), ByVal strComment As String)
+        If strLabel.Length > 0 Then MakeLoad_Cmd("LB " & strLabel, "", True, False)
+        For Each strCmd As String In strLines.ToList
+            MakeLoad_Cmd(strCmd, strComment, True, False)
+            strComment = ""
+        Next
+    End Sub
+
     'Emits one program line: into the active editor at the caret (indented, reserved words and the
     'comment coloured), keeping the program state the dialogs read back (Keep_Program_State), or to
     'the drive through the active terminal (without the comment), keeping the values it sets there

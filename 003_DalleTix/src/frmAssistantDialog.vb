@@ -129,12 +129,7 @@ Public MustInherit Class frmAssistantDialog
             MDMsgBox("One or more Values are Invalid!", MsgBoxStyle.Exclamation, Text, False, "")
             Exit Sub
         End If
-        If strName(txtLabel).Length > 0 Then MakeLoad_Cmd("LB " & strName(txtLabel), "", True, False)
-        Dim strComment As String = txtComment.Text.Trim
-        For Each strCmd As String In strLines()
-            MakeLoad_Cmd(strCmd, strComment, True, False)
-            strComment = ""
-        Next
+        MakeLoad_Lines(strName(txtLabel), strLines(), txtComment.Text.Trim)
         Me.Dispose()
     End Sub
 

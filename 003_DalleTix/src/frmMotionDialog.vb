@@ -95,12 +95,7 @@ Public Class frmMotionDialog
             MDMsgBox("One or more Values are Invalid!", MsgBoxStyle.Exclamation, Text, False, "")
             Exit Sub
         End If
-        If txtLabel.Text.Trim.Length > 0 Then MakeLoad_Cmd("LB " & txtLabel.Text.Trim.ToUpper, "", True, False)
-        Dim strComment As String = txtComment.Text.Trim
-        For Each strCmd As String In strLines().ToList
-            MakeLoad_Cmd(strCmd, strComment, True, False)
-            strComment = ""
-        Next
+        MakeLoad_Lines(txtLabel.Text.Trim.ToUpper, strLines(), txtComment.Text.Trim)
         Me.Dispose()
     End Sub
 
