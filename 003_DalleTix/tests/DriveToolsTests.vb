@@ -19,7 +19,7 @@ Public Class DriveToolsTests
 
     'The program in factory mode with one terminal on the stand-in drive of the given type
     Private Sub Start(iDevice As Integer)
-        T.StartDrive(9600, "")    'serial only: port 503 may be busy
+        T.StartDrive()
         bFactory = True
         T.Start({"Port=""7"" Device=""" & iDevice & """"})
         F = T.F

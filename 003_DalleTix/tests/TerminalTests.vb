@@ -61,14 +61,14 @@ Public Class TerminalTests
     End Sub
 
     'The stand-in drive at its baud rate, on ./COM7 beside the program and on TCP 127.0.0.1:503
-    Friend Shared Sub StartDrive(Optional baud As Integer = 9600, Optional strTCP As String = " --tcp 127.0.0.1")
+    Friend Shared Sub StartDrive(Optional baud As Integer = 9600)
         Dim stub = Path.GetFullPath(Path.Combine(appDir, "../../../stubs/mdrive.py"))
         File.Delete(Path.Combine(appDir, "COM7"))
-        socat = Process.Start(New ProcessStartInfo("socat", "pty,link=COM7,raw,echo=0 EXEC:""python3 " & stub & " --tty COM7 --baud " & baud & strTCP & """") With {.UseShellExecute = False, .WorkingDirectory = appDir, .RedirectStandardError = True})
+        socat = Process.Start(New ProcessStartInfo("socat", "pty,link=COM7,raw,echo=0 EXEC:""python3 " & stub & " --tty COM7 --baud " & baud & " --tcp 127.0.0.1""") With {.UseShellExecute = False, .WorkingDirectory = appDir, .RedirectStandardError = True})
         Dim bListening As Boolean       'port 503 may be another run's stand-in's for a while
         AddHandler socat.ErrorDataReceived, Sub(o, e) bListening = bListening OrElse (e.Data & "").Contains("listening")
         socat.BeginErrorReadLine()
-        Assert.True(Wait(Function() File.Exists(Path.Combine(appDir, "COM7")) And (bListening Or strTCP = ""), 300000))
+        Assert.True(Wait(Function() File.Exists(Path.Combine(appDir, "COM7")) And bListening, 300000))
     End Sub
 
     Friend Shared Sub Signal(sig As String)
