@@ -196,8 +196,7 @@ Public Class IODialog
 
     'No label, or a new name that is no reserved word
     Private Function bLabelOK() As Boolean
-        Dim strLabel As String = txtLabel.Text.Trim.ToUpper
-        Return strLabel.Length = 0 OrElse (bTestLabel(strLabel) AndAlso wFindLabel(strLabel, True, DummyUV, AssistantTypes.DrvTyp, iActiveDoc).Table = 0)
+        Return bNewLabel(txtLabel.Text.Trim.ToUpper)
     End Function
 
     Private Sub txtLabel_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtLabel.TextChanged

@@ -953,6 +953,12 @@ Public Module StartUpModule
         Return 0
     End Function
 
+    'What an assistant dialog's label box takes: no label, or a new name (bTestLabel) the active program
+    'does not use yet
+    Public Function bNewLabel(ByVal strLabel As String) As Boolean
+        Return strLabel.Length = 0 OrElse (bTestLabel(strLabel) AndAlso wFindLabel(strLabel, True, DummyUV, AssistantTypes.DrvTyp, iActiveDoc).Table = 0)
+    End Function
+
     'A name the user may give a new label or variable: a letter, then letters, digits or "_", and no
     'reserved word
     Public Function bTestLabel(ByVal strName As String) As Boolean

@@ -65,9 +65,7 @@ Public Class frmMotionDialog
 
     'No label, or a new name that is no reserved word
     Private Sub txtLabel_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtLabel.TextChanged
-        Dim strLabel As String = txtLabel.Text.Trim.ToUpper
-        txtLabel.ForeColor = If(strLabel.Length = 0 OrElse (bTestLabel(strLabel) AndAlso _
-                             wFindLabel(strLabel, True, DummyUV, AssistantTypes.DrvTyp, iActiveDoc).Table = 0), Color.Blue, Color.Red)
+        txtLabel.ForeColor = If(bNewLabel(txtLabel.Text.Trim.ToUpper), Color.Blue, Color.Red)
     End Sub
 
     ''' <summary>

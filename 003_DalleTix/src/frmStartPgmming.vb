@@ -44,9 +44,7 @@ Public Class frmStartPgmming
 
     'No label, or a new name that is no reserved word
     Private Sub txtLabel_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtLabel.TextChanged
-        Dim strLabel As String = txtLabel.Text.Trim.ToUpper
-        Dim bOK As Boolean = strLabel.Length = 0 OrElse (bTestLabel(strLabel) AndAlso _
-                             wFindLabel(strLabel, True, DummyUV, AssistantTypes.DrvTyp, iActiveDoc).Table = 0)
+        Dim bOK As Boolean = bNewLabel(txtLabel.Text.Trim.ToUpper)
         iValid = If(bOK, iValid Or 2, iValid And 1)
         txtLabel.ForeColor = If(bOK, Color.Blue, Color.Red)
     End Sub
