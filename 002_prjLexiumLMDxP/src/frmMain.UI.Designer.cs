@@ -366,6 +366,7 @@ namespace prjLexiumLMDxP
 			// The boxes beside the table-valued up-downs show their values' text from the start: a read of an equal value raises no ValueChanged
 			nupdnCM_ValueChanged(nupdnCM, System.EventArgs.Empty); nupdnFM_ValueChanged(nupdnFM, System.EventArgs.Empty);
 			nupdnEA_ValueChanged(nupdnEA, System.EventArgs.Empty); nupdnAS_ValueChanged(nupdnAS, System.EventArgs.Empty);
+			nupdnCA_ValueChanged(nupdnCA, System.EventArgs.Empty); nupdnCA2_ValueChanged(nupdnCA2, System.EventArgs.Empty); nupdnCC_ValueChanged(nupdnCC, System.EventArgs.Empty);
 		}
 	}
 }

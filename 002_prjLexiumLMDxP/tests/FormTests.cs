@@ -120,8 +120,8 @@ namespace LMDxP.Tests
 				Assert.Equal(1, f.nupdnTQ.Value);
 				Assert.Equal("", f.txtV.Text + f.txtFWVer.Text);
 				Assert.Equal("Status: Ready", f.lblDLstatus.Text);
-				Assert.Equal(new[] { "0 - Step/Direction", "0 - Step/Direction", "0 - 50 nS", "0 - 50 nS", "0", "0", "0 - Off" },
-					new[] { f.txtCM.Text, f.txtCMb.Text, f.txtFM.Text, f.txtFMb.Text, f.txtEA.Text, f.txtEAb.Text, f.txtAS.Text });
+				Assert.Equal(new[] { "0 - Step/Direction", "0 - Step/Direction", "0 - 50 nS", "0 - 50 nS", "0", "0", "0 - Off", "0 - None", "0", "0 %" },
+					new[] { f.txtCM.Text, f.txtCMb.Text, f.txtFM.Text, f.txtFMb.Text, f.txtEA.Text, f.txtEAb.Text, f.txtAS.Text, f.txtCA.Text, f.txtCA2.Text, f.txtCC.Text });
 			}
 			File.Delete(file);
 		}

@@ -888,7 +888,7 @@ Public Module StartUpModule
             If P(i) Is Nothing Then Continue For
             Dim S As MCode_VAR = GlobalVFs(iFindVF(GlobalVFs, "S" & i))
             If ActiveWindow.Type = WinType.Document Then S = CTLe(iActiveDoc).mcRead_MCodeVar("S" & i)
-            P(i).IO_Type = Val(S.VAL) : P(i).IO_Active = Val(S.VAL2) : P(i).IO_SrcSnk = Val(S.VAL3)
+            P(i).IO_Type = Val(S.VAL) : P(i).IO_Active = Val(S.VAL2) : P(i).IO_SrcSnk = Val(S.VAL3) : P(i).IO_Comment = ""
         Next
         'Drive types that set their points with IS and OS keep inputs 1-4 in GlobalIO1-4, the analog input
         'in GlobalI5 and outputs 1-3 in GlobalIO9-11: at the drive's start values, then as the program's

@@ -548,16 +548,15 @@ Partial Public Class frmDalleTix
         If Doc_Win(iActiveDoc).Changed = True Then
             QuerySaveEdit(iActiveDoc, Doc_Win(iActiveDoc).Name)
         End If
-        ' The old title is kept so the window list entry can be renamed.
-        strOrig = NE(iActiveDoc).strFindName()
+        ' The old file name, under which the window list holds the window, is kept so the entry can be renamed.
+        strOrig = My.Computer.FileSystem.GetFileInfo(Doc_Win(iActiveDoc).Name).Name
 
         Doc_Win(iActiveDoc).Name = strFile
         curFile = My.Computer.FileSystem.GetFileInfo(Doc_Win(iActiveDoc).Name)
         Doc_Win(iActiveDoc).WatchCt = 0
         ReDim Doc_Win(iActiveDoc).WatchList(0)
 
-        ' With full-path titles enabled the old title never equals the bare file name, so the
-        ' entry is always renamed.
+        ' The entry is renamed when the new file's name differs from the old one, in both title modes.
         If strOrig <> curFile.Name Then
             Rename_Windows_Item(strOrig, curFile.Name)
             Rename_WindowList_Item(strOrig, curFile.Name)

@@ -4,6 +4,7 @@ Imports System.Windows.Forms.RichTextBoxFinds
 Public Class frmFind
     Dim iIndex As Integer
     Friend Shared Pattern As System.Windows.Forms.RichTextBoxFinds = System.Windows.Forms.RichTextBoxFinds.WholeWord   'kept for Find Next
+    Friend Shared strLastFind As String = ""      'the text the last search used, kept for Find Next
     Dim bLoaded As Boolean = False
     Dim strOldFind As String = ""
     Dim strOldReplace As String = ""
@@ -62,6 +63,7 @@ Public Class frmFind
         ' position.
         Dim iIndex As Integer
         With cboFind
+            strLastFind = .Text
             ' History changes only for typed text and only when it differs from the last typed
             ' text. The new text goes first, followed by the earlier entries with duplicates and
             ' Nothing removed.

@@ -155,7 +155,7 @@ Partial Public Class frmMotionAnalyzer
         Else
             dVelDiff = dVMax - dVS
             dTimeAccel = CSng(dVS - dVMax) / CSng(dDecel)
-            dDistAccel = CLng(CSng(dVS) * dTimeAccel + CSng(dDecel) * dTimeAccel ^ 2 / 2) 'distance to get to Vmax (to end Accel Ramp)
+            dDistAccel = CLng(CSng(dVS) * dTimeAccel - CSng(dDecel) * dTimeAccel ^ 2 / 2) 'distance to get to Vmax (to end Accel Ramp)
         End If
 
         dTimeDecel = CSng(dVMax - dVI) / CSng(dDecel)

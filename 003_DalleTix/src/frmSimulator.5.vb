@@ -546,7 +546,7 @@ Partial Public Class frmSimulator
                                                         GetValResult = rsltGetValue(strProgramLine, iPtr)
                                                         bActiveFound = (CInt(GetValResult.Value) <> 0)
                                                     End If
-                                                    Plot_Slew(CLng(GetValResult.Value), bActiveFound)
+                                                    Plot_Slew(iDInVal, bActiveFound)
                                                     Exit Do
                                                 Case "ug"
                                                     Exit Do

@@ -71,7 +71,7 @@ Partial Public Class frmSimulator
                             MotTmrCtr = MotTmrMaxCt + 1
                             lVAxis(MotTmrCtr) = 0
                             lVAxis(MotTmrCtr + 1) = 0
-                            lPAxis(MotTmrCtr + 1) = 0
+                            lPAxis(MotTmrCtr) = 0
                             Exit Sub
                         End If
                     End If

@@ -116,12 +116,12 @@ Public Class userctlEditor
     End Sub
 
     Friend Sub Find_Next()
-        If strNewFind.Length = 0 Then
+        If frmFind.strLastFind.Length = 0 Then
             Find_Replace("find")
-        ElseIf rtbEditor.Find(strNewFind, rtbEditor.SelectionStart + rtbEditor.SelectionLength, frmFind.Pattern) >= 0 Then
+        ElseIf rtbEditor.Find(frmFind.strLastFind, rtbEditor.SelectionStart + rtbEditor.SelectionLength, frmFind.Pattern) >= 0 Then
             rtbEditor.ScrollToCaret()
         ElseIf MDMsgBox("At end of program, continue from begining?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Find Results", False, "") = MsgBoxResult.Yes Then
-            If rtbEditor.Find(strNewFind, 0, frmFind.Pattern) >= 0 Then rtbEditor.ScrollToCaret()
+            If rtbEditor.Find(frmFind.strLastFind, 0, frmFind.Pattern) >= 0 Then rtbEditor.ScrollToCaret()
         End If
     End Sub
 

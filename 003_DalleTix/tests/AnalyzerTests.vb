@@ -83,6 +83,12 @@ Public Class AnalyzerTests
     End Sub
 
     <Fact>
+    Public Sub AStartAboveVMSlowsToVMFirst()
+        Start("MA_VS", "15000", "MA_VM", "10000", "MA_D", "100000")
+        Assert.Equal("625", MA.txtDistAccel.Text)                  '15000 × 0.05 − 100000 × 0.05² / 2
+    End Sub
+
+    <Fact>
     Public Sub StoredSetsAreKeptBrowsedAndClearedBesideCalculateAndDefaults()
         Start()
         MA.nudDist_Pos.Value = 25600
@@ -173,13 +179,5 @@ Public Class AnalyzerTests
         MA.nudATweak.Value = 0.5D
         Assert.Equal(0.5D, MA_ATweak(2))
         Assert.Equal(2.5, dAFactor, 6)
-    End Sub
-
-    <Fact>
-    Public Sub SimulatorWindowIsBuiltOnTheChartStandIn()
-        Dim S As New frmSimulator       'not disposed: its Disposed handler needs the editor its Load attaches
-        Assert.Equal(2, S.Chart1.Series.Count)
-        Assert.NotNull(S.tsbtnRun.Image)
-        Assert.NotNull(S.Icon)
     End Sub
 End Class

@@ -18,7 +18,7 @@ Public Class EditWindowTests
         If Directory.Exists(dir) Then Directory.Delete(dir, True)
         Directory.CreateDirectory(dir)
         bDisposing = False : iActiveDoc = 0
-        iFindCt = 0 : iReplaceCt = 0 : strNewFind = "" : strFind = Nothing
+        iFindCt = 0 : iReplaceCt = 0 : strNewFind = "" : frmFind.strLastFind = "" : strFind = Nothing
         watcher.Start()
     End Sub
 
@@ -156,13 +156,16 @@ Public Class EditWindowTests
         D.cboFind.Text = "E" : D.btnFind.PerformClick()
         D.cboFind.Text = "H" : D.btnFind.PerformClick()
         D.btnCancel.PerformClick()
-        Assert.Equal({"H", "E"}, Find("find").cboFind.Items.Cast(Of String))
+        Ed.Select(0, 0)
+        D = Find("find")
+        Assert.Equal({"H", "E"}, D.cboFind.Items.Cast(Of String))
+        D.cboFind.SelectedIndex = 1 : D.btnFind.PerformClick()     'picked from the list, not typed
+        Assert.Equal(4, Ed.SelectionStart)
+        D.btnCancel.PerformClick()
         answers.Enqueue("Yes")
-        F.findnext.PerformClick()           'Ctrl+N: no "H" after the selected one, so it asks
+        F.findnext.PerformClick()           'Ctrl+N: no "E" after the selected one, so it asks
         Assert.Single(msgs)
-        Assert.Equal(0, Ed.SelectionStart)
-        F.findnext.PerformClick()
-        Assert.Equal(6, Ed.SelectionStart)
+        Assert.Equal(4, Ed.SelectionStart)
     End Sub
 
     <Fact>

@@ -54,9 +54,11 @@ Public Class EditorTests
         Return strFile
     End Function
 
+    Private strSetup As String = ""     'more attributes of the settings' Setup element
+
     'Writes the settings file the program reads at its start, then starts the main window
     Private Function Start(ParamArray docs() As String) As frmDalleTix
-        Dim x = "<VALNOTRA_Terminal><Setup DocCt=""" & docs.Length & """ LastDirectory=""" & dir & """/>" &
+        Dim x = "<VALNOTRA_Terminal><Setup DocCt=""" & docs.Length & """ LastDirectory=""" & dir & """" & strSetup & "/>" &
                 "<FileHistory Ct=""" & docs.Length & """" & String.Concat(docs.Select(Function(d, i) " F" & (i + 1) & "=""" & d & """")) & "/>" &
                 String.Concat(docs.Select(Function(d, i) "<Doc_" & (i + 1) & " Name=""" & d & """/>")) & "</VALNOTRA_Terminal>"
         File.WriteAllText(Path.Combine(Path.GetDirectoryName(GetType(frmDalleTix).Assembly.Location), "DalleTix.ltmx"), x)
@@ -132,6 +134,7 @@ Public Class EditorTests
     Public Sub ReopenOverAChangedProgramAnsweredNoKeepsTheWindowListed()
         Dim p1 = Prog("p1.axt", "SL 5")
         Dim p2 = Prog("p2.ixt", "VA X = 2")
+        strSetup = " FullName=""1"""                           'full-path titles
         Start(p1, p2)
         NE(2).Close()                                           'p2 stays in the file history
         CTLe(1).rtbEditor.SelectedText = "H" & vbLf             'changed: the title ends in " *"
@@ -139,6 +142,8 @@ Public Class EditorTests
         Assert.StartsWith("Save Changes to", msgs.Single)
         Assert.Equal({"p2.ixt"}, Windows.Skip(1).Take(WindowCt).Select(Function(w) w.Name))
         Assert.Equal("p2.ixt", F.mnuWindow.DropDownItems(F.mnuWindow.DropDownItems.Count - 1).Text)
+        Assert.Equal(p2, NE(1).Text)
+        Assert.Equal("p2.ixt", ActiveWindow.Name)                'File > Print finds the program
     End Sub
 
     <Fact>

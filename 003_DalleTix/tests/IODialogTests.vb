@@ -180,5 +180,18 @@ Public Class IODialogTests
         Assert.Equal(Color.Red, colour)
         Assert.Equal("One or more Values are Invalid!", A.msgs.Single)
         Assert.Equal({"S7 = 33, 0", "S8 = 33, 0"}, A.Lines.Where(Function(s) s.StartsWith("S7") Or s.StartsWith("S8")))
+        A.fills.Enqueue(Sub(d As frmGlobalMDIIOSettings)
+                            d.txt1.Text = "start"
+                            d.btnSet.PerformClick()
+                        End Sub)
+        A.F.btnGlobal_IO.PerformClick()
+        A.F.mnuAssistant.PerformClick() : A.F.mnuAssistant.PerformClick()     'the assistant opened again reads the program anew
+        Dim strComment As String = Nothing
+        A.fills.Enqueue(Sub(d As frmGlobalMDIIOSettings)
+                            strComment = d.txt1.Text                 'a comment is typed for one Set only
+                            d.btnCancel.PerformClick()
+                        End Sub)
+        A.F.btnGlobal_IO.PerformClick()
+        Assert.Equal("", strComment)
     End Sub
 End Class

@@ -157,7 +157,7 @@ Public Class SimulatorTests
 
     <Fact>
     Public Sub MovesArePlayedIntoPositionVelocityAndTheGraphOfEachType()
-        Start("j2m.ixt", "LB GO", "MR 1500", "H", "MA 1000", "H", "E", "LB SLEW", "SL 20000", "LB RAMP", "BR RAMP, VC", "SL 0", "H", "E", "LB THERE", "MA 1000", "H", "E", "")
+        Start("j2m.ixt", "LB GO", "MR 1500", "H", "MA 1000", "H", "E", "LB SLEW", "SL 20000, 1", "LB RAMP", "BR RAMP, VC", "SL 0", "H", "E", "LB THERE", "MA 1000", "H", "E", "")
         Open()
         Dim Pts = Function(i As Integer) S.Chart1.Series.Cast(Of DataVisualization.Charting.Series).SelectMany(Function(Sr) Sr.Points).Select(Function(P) If(i = 0, P.XValue, P.YValues(0))).ToList
         Dim dMax() As Double = {0, 1500, 20000, 1000}           'the graph's largest X (position), Y (velocity), Y (position)
@@ -198,6 +198,9 @@ Public Class SimulatorTests
         Raise(S.ckbI1, "OnClick", EventArgs.Empty)                                  'left again: home
         Assert.Equal(0, iHoming_Status)
         Assert.Equal("0", CTLe(1).strReadSet_Var(True, "v"))
+        Dim strP = CTLe(1).strReadSet_Var(True, "p"), tHomed = Now.AddMilliseconds(500)
+        WaitFor(Function() Now > tHomed)
+        Assert.Equal(strP, CTLe(1).strReadSet_Var(True, "p"))  'homed: P stays put
         S.tsbtnStop.PerformClick()
     End Sub
 
@@ -207,7 +210,8 @@ Public Class SimulatorTests
         Open(1)
         Dim Ed As RTBExVB.RichTextBoxEx = CTLe(1).rtbEditor
         Ed.Select(Ed.GetFirstCharIndexFromLine(6), 0)
-        S.tsbtnBP.PerformClick()
+        Assert.True(CTLe(1).toggleBP.Enabled)
+        CTLe(1).toggleBP.PerformClick()                         'the editor's right-click item
         S.tsbtnRun.PerformClick()
         WaitFor(Function() CTLe(1).bPgmPaused)
         Assert.Equal(7, CTLe(1).iPgmCurLine)                    'stopped before the breakpoint's line
