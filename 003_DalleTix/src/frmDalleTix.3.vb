@@ -548,8 +548,8 @@ Partial Public Class frmDalleTix
         If Doc_Win(iActiveDoc).Changed = True Then
             QuerySaveEdit(iActiveDoc, Doc_Win(iActiveDoc).Name)
         End If
-        ' The old file name, under which the window list holds the window, is kept so the entry can be renamed.
-        strOrig = My.Computer.FileSystem.GetFileInfo(Doc_Win(iActiveDoc).Name).Name
+        ' The old title's file name, under which the window list holds the window, is kept so the entry can be renamed.
+        strOrig = NE(iActiveDoc).strFindName()
 
         Doc_Win(iActiveDoc).Name = strFile
         curFile = My.Computer.FileSystem.GetFileInfo(Doc_Win(iActiveDoc).Name)

@@ -114,13 +114,14 @@ Public Class frmEdit
         End If
     End Sub
     ''' <summary>
-    ''' Drops the " *" suffix and what follows, e.g. "Pgm1 *" gives "Pgm1".
+    ''' Drops the " *" suffix and what follows, e.g. "Pgm1 *" gives "Pgm1", and a full-path title's
+    ''' folders: the window list holds the file name.
     ''' </summary>
     Friend Function strFindName() As String
         Dim strTemp As String = Me.Text
         Dim iPos As Integer = InStr(1, Me.Text, " *")
         If iPos > 0 Then strTemp = Mid(Me.Text, 1, iPos - 1)
-        Return strTemp
+        Return IO.Path.GetFileName(strTemp)
     End Function
 
 End Class

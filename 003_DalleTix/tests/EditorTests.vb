@@ -144,6 +144,8 @@ Public Class EditorTests
         Assert.Equal("p2.ixt", F.mnuWindow.DropDownItems(F.mnuWindow.DropDownItems.Count - 1).Text)
         Assert.Equal(p2, NE(1).Text)
         Assert.Equal("p2.ixt", ActiveWindow.Name)                'File > Print finds the program
+        F.ActiveControl = Nothing : CTLe(1).rtbEditor.Focus() : Application.DoEvents()     'a click into it
+        Assert.Equal("p2.ixt", ActiveWindow.Name)                'and so does Edit > Find
     End Sub
 
     <Fact>
