@@ -9,7 +9,10 @@ stubs/pdfprinter.sh   # stand-in printer (CUPS + cups-pdf) for the print test
 gcc -shared -fPIC -o build/ptyshim.so stubs/ptyshim.c -ldl && export LD_PRELOAD=$PWD/build/ptyshim.so  # Mono SerialPort on a stand-in drive's pty (stubs/)
 runner=$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 export MONO_GC_PARAMS=nursery-size=64m   # fewer collections while a test runs (see 003_DalleTix/tests/EachTestAlone.vb)
-run() { timeout -k 10 1800 xvfb-run -a mono "$runner" $(ls build/tests/*/*.Tests.dll) -parallel none -noshadow 2>&1 | tee build/tests.log; return ${PIPESTATUS[0]}; }
+# Output goes to a file, not a pipe: stand-ins a crashed run leaves behind (socat, python3) would hold a pipe open.
+# timeout leads its own process group, so what is left of the run is ended with it.
+run() { timeout -k 10 1200 xvfb-run -a mono "$runner" $(ls build/tests/*/*.Tests.dll) -parallel none -noshadow >build/tests.log 2>&1 &
+  local pid=$! rc; wait $pid; rc=$?; kill -- -$pid 2>/dev/null; cat build/tests.log; return $rc; }
 set +e
 run; rc=$?
 # Mono 6.8 can still crash natively in libgdiplus (exit 134) or hang in its crash reporter (timeout, 124): once more
