@@ -206,6 +206,9 @@ Partial Public Class frmDalleTix
         printpreview.Height = Me.Height
         printpreview.Width = Me.Width
         printpreview.ShowDialog(Me)
+        bPrintRVPic = False
+        bPrintRVTxt = False
+        printpreview.Dispose()
         PrintDocument1.PrintController = New Printing.StandardPrintController    'Mono's preview leaves its controller on the document, and the next print or preview would go to it
 
     End Sub
@@ -340,7 +343,7 @@ Partial Public Class frmDalleTix
                         rows = 1
 
                     End If
-                    If i = .Rows.Count - 2 Then
+                    If i = .Rows.Count - 1 Then
                         'the last row
 
                         For j As Integer = 0 To Me.maxPagesWide - 1
@@ -380,14 +383,15 @@ Partial Public Class frmDalleTix
         Dim edit As RichTextBoxEx
 
 
-        ' The bitmap flag is tested first. Both flags are cleared in EndPrint, so the next print
-        ' falls through to the document editor.
+        ' The bitmap flag is tested first. Both flags are cleared after a print or preview, so the
+        ' next print falls through to the document editor.
         If bPrintRVPic Then
             Dim ctlBitmap As New Bitmap(frmRamViewer.dgRamViewer.Width, frmRamViewer.dgRamViewer.Height)
 
             frmRamViewer.dgRamViewer.DrawToBitmap(ctlBitmap, New Rectangle(0, 0, frmRamViewer.dgRamViewer.Width, frmRamViewer.dgRamViewer.Height))
 
             e.Graphics.DrawImage(ctlBitmap, 0, 0)
+            ctlBitmap.Dispose()
 
 
         ElseIf bPrintRVTxt Then
@@ -442,7 +446,7 @@ Partial Public Class frmDalleTix
 
                     'now print the rows 
 
-                    For k As Integer = pages(i).startRow To (pages(i).startRow + pages(i).rows)
+                    For k As Integer = pages(i).startRow To (pages(i).startRow + pages(i).rows - 1)
 
                         xOffset = .RowHeadersWidth
 
@@ -510,9 +514,12 @@ Partial Public Class frmDalleTix
         If CTLe(iActiveDoc) IsNot Nothing Then CTLe(iActiveDoc).rtbEditor.FormatRangeDone()
 
         ' Menu handlers set these flags just before printing or previewing. Clearing them here
-        ' keeps a RAM Viewer print from affecting the next ordinary print.
-        bPrintRVPic = False
-        bPrintRVTxt = False
+        ' keeps a RAM Viewer print from affecting the next ordinary print. A preview keeps them
+        ' set so its print button prints the same report; Preview clears them when it closes.
+        If e.PrintAction <> System.Drawing.Printing.PrintAction.PrintToPreview Then
+            bPrintRVPic = False
+            bPrintRVTxt = False
+        End If
 
     End Sub
 #End Region
@@ -703,6 +710,7 @@ Partial Public Class frmDalleTix
                     hyWin = Find_SrcDst_Ptr(strText)
                     StartUpModule.strTo = hyWin.Name
                     StartUpModule.iActvCom = hyWin.Pointer
+                    StartUpModule.iActvDoc = StartUpModule.iActiveDoc
                 End If
             End If
         ElseIf InStr(strText, "To: ") > 0 Then

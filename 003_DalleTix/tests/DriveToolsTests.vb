@@ -70,6 +70,7 @@ Public Class DriveToolsTests
         Assert.NotNull(strPrinted(dtStart, Function(s) s = vbFormFeed))     'the picture, no text
         Dim strText = strPrinted(dtStart, Function(s) s.Contains("03F0"))
         Assert.StartsWith("Addr" & vbLf & "0000" & vbLf, strText)
+        Assert.Equal(64, System.Text.RegularExpressions.Regex.Matches(strText, "\b0[0-3][0-9A-F]0\b").Count)    'each row once, the last too
         Assert.Empty(T.msgs.Skip(1))
         F.mnuRamViewer.PerformClick()
         Assert.False(F.mnuPrintRamViewer.Available Or F.mnuRamViewer.Checked)
