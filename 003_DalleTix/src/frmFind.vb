@@ -149,7 +149,7 @@ Public Class frmFind
 
             ' Find selects each match it finds, so this replaces the match left by the previous
             ' Find or Replace click.
-            If CTL.SelectionLength > 0 Then
+            If CTL.SelectionLength > 0 AndAlso String.Compare(CTL.SelectedText, cboFind.Text, (Pattern And System.Windows.Forms.RichTextBoxFinds.MatchCase) = 0) = 0 Then
                 CTL.SelectedText = cboReplace.Text
                 ' The next search then starts where the replacement left the caret.
                 iIndex = CTL.SelectionStart
@@ -160,7 +160,7 @@ Public Class frmFind
                 iIndex = iIndexTest + cboFind.Text.Length
                 CTLe(iActiveDoc).rtbEditor.Focus()
             Else
-                iret = MDMsgBox("At end of program, continue from begining?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, "Find Results", False, "")
+                iret = MDMsgBox("At end of program, continue from begining?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Find Results", False, "")
                 If iret = MsgBoxResult.Yes Then
                     ' This only rewinds the position; the user presses the button again to search.
                     iIndex = 0
@@ -182,7 +182,7 @@ Public Class frmFind
             CTLe(iActiveDoc).rtbEditor.ScrollToCaret()
             CTLe(iActiveDoc).rtbEditor.Focus()
         Else
-            iret = MDMsgBox("At end of program, continue from begining?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, "Replace Results", False, "")
+            iret = MDMsgBox("At end of program, continue from begining?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Replace Results", False, "")
             If iret = MsgBoxResult.Yes Then
                 iIndex = 0
             End If

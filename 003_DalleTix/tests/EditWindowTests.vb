@@ -126,6 +126,9 @@ Public Class EditWindowTests
         D.btnReplaceAll.PerformClick()      'goes on from there, then from the top
         Assert.Equal({"MR 100", "MAX = 1", "MR 5", "MR 0", ""}, Ed.Lines)
         Assert.Equal("Replaced 2 occurances of ""MR""." & vbCrLf & "Continue from begining?", msgs(1))
+        Ed.Select(3, 3)
+        D.btnReplace.PerformClick()         'a selection that is not the text searched for stays
+        Assert.Equal("MR 100", Ed.Lines(0))
     End Sub
 
     <Fact>
