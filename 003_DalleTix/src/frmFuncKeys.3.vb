@@ -83,18 +83,19 @@ Partial Public Class frmFuncKeys
                         bFuncEmpty = True
                         strGrpName((iCnt / .FButtons)) = ""
                     Else
+                        bFuncEmpty = False
                         strGrpName((iCnt / .FButtons)) = .FuncGrpName((iCnt / .FButtons))
                     End If
                 End If
-                ' bFuncEmpty is never reset, so once a group without a name is met, no key of that
-                ' group or any later group is copied into strFunc.
+                ' bFuncEmpty is set per group, so no key of a group without a name is copied into
+                ' strFunc.
                 If bFuncEmpty = False Then
                     ' strFunc is 1-based. With 10 buttons, key 23 (third group, fourth key) goes
                     ' to strFunc(24, ...). Column 1 holds captions and column 2 contents.
-                    ' Fill_Fields reads ten entries per group, so the two layouts line up only
-                    ' when FButtons is 10.
-                    strFunc(iCnt + 1, 1) = .FuncKey(iCnt).Caption
-                    strFunc(iCnt + 1, 2) = .FuncKey(iCnt).Data
+                    ' Each group takes ten entries, as Fill_Fields reads them, whatever FButtons
+                    ' is.
+                    strFunc((iCnt \ .FButtons) * 10 + iMod + 1, 1) = .FuncKey(iCnt).Caption
+                    strFunc((iCnt \ .FButtons) * 10 + iMod + 1, 2) = .FuncKey(iCnt).Data
                 End If
             Next iCnt
         End With
