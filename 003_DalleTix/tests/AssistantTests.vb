@@ -12,6 +12,7 @@ Public Class AssistantTests
     Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "dalletix_assistant")
     Friend ReadOnly fills As New Queue(Of Action(Of Object))     'one per dialog shown, in turn
     Friend ReadOnly msgs As New List(Of String)
+    Private ReadOnly answers As New Queue(Of String)                  'Yes for the next message boxes, then OK
     Private bFilling As Boolean
     Friend F As frmDalleTix
     Private WithEvents watcher As New Timer With {.Interval = 50}
@@ -34,7 +35,7 @@ Public Class AssistantTests
     Private Sub watcher_Tick(sender As Object, e As EventArgs) Handles watcher.Tick
         For Each m As frmMDMsgBox In Application.OpenForms.OfType(Of frmMDMsgBox).ToList()
             msgs.Add(m.lblMsg.Text)
-            m.btnOK.PerformClick()
+            If answers.Count > 0 AndAlso answers.Dequeue() = "Yes" Then m.btnYes.PerformClick() Else m.btnOK.PerformClick()
         Next
         If bFilling Then Exit Sub
         For Each d As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso x.Visible AndAlso Not TypeOf x Is frmMDMsgBox).ToList()
@@ -169,6 +170,14 @@ Public Class AssistantTests
         Assert.Equal({"VA GV = 1", "VA CNT = 5 'count", ""}, Lines)
         Assert.Equal("5", CTLe(1).strReadSet_Var(True, "cnt"))
         Assert.Equal(2, CTLe(1).iGlobalUV_Ct)
+        fills.Enqueue(Sub(d As frmGlobalUserVars)
+                          answers.Enqueue("Yes")
+                          d.txtName.Text = "GV" : d.txtValue.Text = "9" : d.btnNew.PerformClick()   'overwritten, then cancelled
+                          d.btnCancel.PerformClick()
+                      End Sub)
+        F.btnUserVariables.PerformClick()
+        Assert.Equal("Label already exists. Overwrite?", msgs.Last)
+        Assert.Equal("1", CTLe(1).strReadSet_Var(True, "gv"))
     End Sub
 
     <Fact>
