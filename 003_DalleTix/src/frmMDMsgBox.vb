@@ -112,9 +112,15 @@ Public Class frmMDMsgBox
                 Else
                     MBR = DialogResult.OK
                 End If
+            Case 1      ' Show Ok & Cancel
+                If ckbCheckBox.Visible And ckbCheckBox.Checked Then
+                    MBR = DialogResult.Yes
+                Else
+                    MBR = DialogResult.OK
+                End If
             ' MBR is not set here, so the result is what the checkbox handler last stored, either
             ' Yes or None.
-            Case 1, 2       ' Show Ok & Cancel, Abort Retry Ignore
+            Case 2       ' Abort Retry Ignore
             Case 3, 4       ' Yes, No, Cancel
                 MBR = System.Windows.Forms.DialogResult.No
             Case 5      '   Retry, Cancel
