@@ -171,6 +171,7 @@ Partial Public Class frmMotionAnalyzer
 			MA_MS = MA_StoredSettings(iRstPtr).MS
 			MA_ENCEN = MA_StoredSettings(iRstPtr).ENCEN
 			MA_ENCLINES = MA_StoredSettings(iRstPtr).ENCLINES
+			MA_STPS_REV = MSELs(MA_MS) * (360 / MA_SA)
 			' This must be recomputed before the conversions below, since counts mode with the
 			' encoder enabled multiplies by it.
 			MA_MTRENC = MA_STPS_REV / (MA_ENCLINES * 4)
