@@ -398,7 +398,7 @@ Partial Public Class frmMotionAnalyzer
     Private Sub txtStpAngle_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtStpAngle.KeyUp
         Dim d As Double
         If txtStpAngle.Text.Length > 0 Then
-            d = CDbl(txtStpAngle.Text)
+            d = Val(txtStpAngle.Text)
             ' Angles above 90 degrees are only flagged. They are still accepted on Enter.
             If d > 90 Then
                 txtStpAngle.ForeColor = Color.Red
@@ -587,7 +587,9 @@ Partial Public Class frmMotionAnalyzer
         Dim bm As New Bitmap(memStream)
 
         ' Copies the bitmap to the clipboard.
-        Clipboard.SetDataObject(bm)
+        Clipboard.SetDataObject(bm, True)
+        bm.Dispose()
+        memStream.Dispose()
 
     End Sub
 

@@ -129,6 +129,9 @@ Public Class AnalyzerTests
         Assert.Equal(1.28D, MA.nudDist_Pos.Value)
         MA.mnuLMM.PerformClick()
         Assert.True(MA.mnuStpAngle.Enabled)
+        MA.txtStpAngle.Text = "."
+        Raise(MA.txtStpAngle.TextBox, "OnKeyUp", New KeyEventArgs(Keys.OemPeriod))    'a period typed first
+        Assert.Equal(Color.Black, MA.txtStpAngle.ForeColor)
         MA.txtStpAngle.Text = "0.9"
         Raise(MA.txtStpAngle.TextBox, "OnKeyPress", New KeyPressEventArgs(Chr(13)))
         Assert.Equal(80000.0, MA_STPS_REV)
