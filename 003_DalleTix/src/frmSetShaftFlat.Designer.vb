@@ -149,7 +149,7 @@ Partial Class frmSetShaftFlat
         Me.tsslPortSettings.Name = "tsslPortSettings"
         Me.tsslPortSettings.Size = New System.Drawing.Size(83, 17)
         Me.tsslPortSettings.Text = "192.168.33.17"
-        Me.tsslPortSettings.ToolTipText = "Port Number and Baudrate \r"
+        Me.tsslPortSettings.ToolTipText = "Port Number and Baudrate " & Global.Microsoft.VisualBasic.ChrW(13)
         '
         'spShaftFlat
         '
