@@ -173,7 +173,7 @@ Partial Public Class frmSimulator
                     If iActive = 0 Then
                       .Maximum = 20 : .Minimum = 0
                     Else
-                      .Maximum = 20 : .Minimum = 0
+                      .Maximum = 20 : .Minimum = 4
                     End If
                   End If
                   If lblAnalog.Text = "Counts" Then SetAnalogUnits(True, TypeIndex, iActive) Else SetAnalogUnits(False, TypeIndex, iActive)
@@ -355,7 +355,7 @@ Partial Public Class frmSimulator
 
           INPS(6) = New IO_SETUP
           INPS(6).Type = 0 : INPS(6).Active = 1
-          .strReadSet_Var(False, "IS", "6", CBool(INPS(i).Type.ToString), CStr(True), INPS(i).Active.ToString)
+          .strReadSet_Var(False, "IS", "6", CBool(INPS(6).Type.ToString), CStr(True), INPS(6).Active.ToString)
 
           ReDim INPL(6)
           ReDim INPE(6)
@@ -465,7 +465,7 @@ Partial Public Class frmSimulator
 
       ' Scales to 0..4095. For example, on a 0-10 V range, 5 V gives 5/10*4095 = 2047.5, which
       ' CType rounds to 2048 (round half to even).
-      iRange = CType(((nudAnalogIn.Value - nudAnalogIn.Minimum) / (nudAnalogIn.Maximum) * 4095), Int64)
+      iRange = CType(((nudAnalogIn.Value - nudAnalogIn.Minimum) / (nudAnalogIn.Maximum - nudAnalogIn.Minimum) * 4095), Int64)
       strAnalog = Format(iRange, "")
       .strReadSet_Var(False, "i5", strAnalog, True, "")
       UpdateWatchList()
@@ -479,7 +479,7 @@ Partial Public Class frmSimulator
     With CTLe(iSimActDoc)
       ' Scales to 0..1023. For example, 12 mA on a 0-20 mA range gives 12/20*1023 = 613.8, which
       ' becomes 614.
-      iRange = CType(((nudIO5.Value - nudIO5.Minimum) / (nudIO5.Maximum) * 1023), Int64)
+      iRange = CType(((nudIO5.Value - nudIO5.Minimum) / (nudIO5.Maximum - nudIO5.Minimum) * 1023), Int64)
       strAnalog = Format(iRange, "")
       .strReadSet_Var(False, "i5", strAnalog, True, "")
       UpdateWatchList()
