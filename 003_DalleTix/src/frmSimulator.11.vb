@@ -86,7 +86,7 @@ Partial Public Class frmSimulator
                 CTLe(iSimActDoc).strREADSET_VAR(0, "if", "0", 1)
                 ' An empty response stores 0 in the variable.
                 If strInputResponse.Length > 0 Then
-                    CTLe(iSimActDoc).strREADSET_VAR(0, strInputVar, CDbl(strInputResponse).ToString, 1)
+                    CTLe(iSimActDoc).strREADSET_VAR(0, strInputVar, Val(strInputResponse).ToString, 1)
                 Else
                     CTLe(iSimActDoc).strREADSET_VAR(0, strInputVar, 0, 1)
                 End If
@@ -157,7 +157,7 @@ Partial Public Class frmSimulator
             ' Maximum is raised before Value is set, because NumericUpDown rejects a Value outside
             ' Minimum..Maximum.
             nudAnalogIn.Maximum = 4095
-            nudAnalogIn.Value = CInt(iVal)
+            nudAnalogIn.Value = CInt(Min(iVal, 4095))
             nudAnalogIn.Increment = 1
             nudAnalogIn.DecimalPlaces = 0
         Else
@@ -247,7 +247,7 @@ Partial Public Class frmSimulator
             End If
             lblIO5.Text = "Counts"
             nudIO5.Maximum = 1023
-            nudIO5.Value = CInt(iVal)
+            nudIO5.Value = CInt(Min(iVal, 1023))
             nudIO5.Increment = 1
             nudIO5.DecimalPlaces = 0
         Else
