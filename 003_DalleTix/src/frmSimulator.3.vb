@@ -498,7 +498,10 @@ Partial Public Class frmSimulator
                                                                 End Select
                                                                 iTblElement = 0
                                                                 bTB = False
-                                                                Exit Do
+                                                                dValue = strProcessSym(dValue, dTmpVal, Sym, Func)
+                                                                Sym = ""
+                                                                Func = ""
+                                                                dTmpVal = 0
                                                         End Select
 
                                                     Else
