@@ -62,7 +62,7 @@ Partial Public Class frmSimulator
                     .LocalUV(.iLocalUV_Ct).UV_Value = strVal
                     .LocalUV(.iLocalUV_Ct).UV_Comment = strComment
                 End If
-            Loop Until iLoopCt = iLoopMax
+            Loop Until iLoopCt >= iLoopMax
         End With
     End Sub
 
