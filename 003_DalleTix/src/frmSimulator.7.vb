@@ -165,7 +165,7 @@ Partial Public Class frmSimulator
                     Else
                         dY = dX - dPosErr
                         dT1 = CSng(dPosErr - dX) / CSng(lT3)
-                        lDis1 = CLng(CSng(dPosErr) * dT1 + CSng(lT3) * dT1 ^ 2 / 2)
+                        lDis1 = CLng(CSng(dPosErr) * dT1 - CSng(lT3) * dT1 ^ 2 / 2)
                     End If
 
                     dT3 = CSng(dX - dVI) / CSng(lT3)
@@ -405,7 +405,7 @@ Partial Public Class frmSimulator
         With CTLe(iSimActDoc)
             lMS = Val(.strReadSet_Var(1, "ms", "", True, "", ""))
             ' The limit grows with MS. MS = 256 allows speeds up to 2,560,000.
-            If lVel > lMS * 10000 Then
+            If Math.Abs(lVel) > lMS * 10000 Then
                 strASIC_Vel_Range = "VM_VI_VEL"
             End If
         End With
@@ -461,39 +461,44 @@ Partial Public Class frmSimulator
                     If bEE Then
                         ' EE = 1, 3, or -1 so ratio required
                         fEE_Ratio = (Val(.strReadSet_Var(1, "ms", "", True, "", "")) * 200) / (Val(.strReadSet_Var(1, "el", "", True, "", "")) * 4)
-                        If fEE_Ratio < 2 Then strErr = "ILLEGAL_MTR_ENC"
+                        If fEE_Ratio < 2 Then
+                            strErr = "ILLEGAL_MTR_ENC"
+                            strErrText = "The current MS and EL generate a Motor/Encoder Ratio < 2.0"
+                        End If
                         lY = lY * fEE_Ratio
                     End If
 
 
                     ' The mode is set to slew before any velocity change is issued.
-                    .strReadSet_Var(0, "md", "sl", True, "", "")
-                    '---Check to see if it is a Full DIR change, current VEL = 0
-                    If StartUpModule.lCurVel = 0 Then
+                    If strErr.Length = 0 Then
+                        .strReadSet_Var(0, "md", "sl", True, "", "")
+                        '---Check to see if it is a Full DIR change, current VEL = 0
+                        If StartUpModule.lCurVel = 0 Then
+                            iDIR = iNewDir
+                        End If
+                        ' Reversing while MV reports motion needs a full stop first. When the current
+                        ' velocity is already 0, iDIR was switched above and no stop is requested.
+                        If .strReadSet_Var(1, "mv", "", True, "", "") <> "0" And iDIR <> iNewDir Then
+                            'Dir Change and Non-Zero Vel
+                            bDirChg = True
+                            Call Change_Velocity(0)
+                        End If
+                        While bDirChg
+                            Application.DoEvents()
+                        End While
+                        ' A program stop during the wait leaves without setting the new velocity and
+                        ' without reporting an error.
+                        If .bPgmStopped Then Exit Sub
                         iDIR = iNewDir
+                        ' Only the magnitude is passed; the direction travels in iDIR.
+                        Call Change_Velocity(lY)
                     End If
-                    ' Reversing while MV reports motion needs a full stop first. When the current
-                    ' velocity is already 0, iDIR was switched above and no stop is requested.
-                    If .strReadSet_Var(1, "mv", "", True, "", "") <> "0" And iDIR <> iNewDir Then
-                        'Dir Change and Non-Zero Vel
-                        bDirChg = True
-                        Call Change_Velocity(0)
-                    End If
-                    While bDirChg
-                        Application.DoEvents()
-                    End While
-                    ' A program stop during the wait leaves without setting the new velocity and
-                    ' without reporting an error.
-                    If .bPgmStopped Then Exit Sub
-                    iDIR = iNewDir
-                    ' Only the magnitude is passed; the direction travels in iDIR.
-                    Call Change_Velocity(lY)
                 Else
                     If ok = 5 Then
                         strErr = "MTN_STOPPED"
                         strErrText = "Stop Switch Active"
                     Else
-                        If iDIR = 0 Then
+                        If iNewDir = 0 Then
                             strErr = "LIMIT_M_STP"
                             strErrText = "Attempting to Slew into an active Minus Limit Switch"
                         Else
