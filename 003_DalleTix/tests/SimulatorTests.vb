@@ -153,6 +153,11 @@ Public Class SimulatorTests
         S.tsbtnStop.PerformClick()
         Assert.True(CTLe(1).bPgmStopped)
         Assert.False(CTLe(1).bPgmRunning)
+        S.tsbtnRun.PerformClick()
+        WaitFor(Function() bInputPending)
+        Keys("-" & vbCr)                                        'no number: 0
+        WaitFor(Function() CTLe(1).bPgmStopped)
+        Assert.EndsWith("X=0" & vbCrLf, S.txtPrintConsole.Text)
     End Sub
 
     <Fact>
@@ -242,17 +247,18 @@ Public Class SimulatorTests
 
     <Fact>
     Public Sub AProgramsErrorsAreShownLoggedAndSetER()
-        Start("j4.ixt", "LB START", "Q = 5", "V = 5", "= 5", "TE = 1", "ER = 99", "ER = 0", "E", "")
+        Start("j4.ixt", "LB START", "Q = 5", "V = 5", "= 5", "TE = 1", "ER = 99", "SL -3000000", "ER = 0", "E", "")
         Open(1)
         S.tsbtnStepInto.PerformClick()
         For Each strMsg As String In {"", "00002: [1] - Unknown Label or User Variable", "00003: [3] - Variable or Flag is Read Only",
-                                      "00004: [1] - Unknown Label or User Variable", "00005: [2] - Trip Not Defined", "00006: [99] - Unknown error", ""}
+                                      "00004: [1] - Unknown Label or User Variable", "00005: [2] - Trip Not Defined", "00006: [99] - Unknown error",
+                                      "00007: [9] - Trying to SL at a rate > 3000 RPM", ""}
             S.tsbtnStepInto.PerformClick()
             Assert.Equal(strMsg, S.txtErrorMsg.Text)
         Next
         Assert.Equal(Color.Black, S.txtErrorMsg.ForeColor)      'ER = 0 clears the error
         Assert.Equal({"0", "0"}, {CTLe(1).strReadSet_Var(True, "er"), CTLe(1).strReadSet_Var(True, "ef")})
-        Assert.Equal({1, 3, 1, 2, 99, 0}, CTLe(1).ErLog.Skip(1).Select(Function(L) L.Er))     'the log, ER = 0 too
+        Assert.Equal({1, 3, 1, 2, 99, 9, 0}, CTLe(1).ErLog.Skip(1).Select(Function(L) L.Er))     'the log, ER = 0 too
     End Sub
 
     <Fact>
@@ -261,6 +267,8 @@ Public Class SimulatorTests
         Open()
         Keys("VA N = 2 + 3 * 4 - 6 / 2" & vbCr)                  'no precedence: ((2 + 3) * 4 - 6) / 2
         Keys("VA I = 1" & vbCr & "VA A(3) = 5" & vbCr)          'A0, A1 and A2
+        Keys("VA B(0) = 1" & vbCr)                              'B0 alone
+        Assert.Equal("1", CTLe(1).strReadSet_Var(True, "B0"))
         Keys("A(I) = 7 & 3 | 8 ^ 1 ! 8 ' bits" & vbCr)         'A(I) names A1; a comment ends the line
         Keys("F1 = 3.14159" & vbCr)
         S.txtPrintConsole.Clear()
