@@ -516,7 +516,7 @@ Partial Public Class frmDalleTix
         ' Menu handlers set these flags just before printing or previewing. Clearing them here
         ' keeps a RAM Viewer print from affecting the next ordinary print. A preview keeps them
         ' set so its print button prints the same report; Preview clears them when it closes.
-        If e.PrintAction <> System.Drawing.Printing.PrintAction.PrintToPreview Then
+        If e.PrintAction <> Printing.PrintAction.PrintToPreview Then
             bPrintRVPic = False
             bPrintRVTxt = False
         End If

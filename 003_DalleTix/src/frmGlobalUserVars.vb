@@ -68,11 +68,7 @@ Private Sub frmGlobalUserVars_Load(ByVal sender As System.Object, ByVal e As Sys
     txtValue.Text = "0"
     txtComment.Text = ""
     If Not IsNothing(StartUpModule.CTLe(StartUpModule.iActiveDoc).GlobalUV) Then
-        ReDim LclUV(UBound(StartUpModule.CTLe(StartUpModule.iActiveDoc).GlobalUV))
-        For j As Integer = 1 To UBound(LclUV)
-            LclUV(j) = New StartUpModule.USER_VAR
-            StartUpModule.Fill_UV1_with_UV2(LclUV(j), StartUpModule.CTLe(StartUpModule.iActiveDoc).GlobalUV(j))
-        Next
+        LclUV = CType(StartUpModule.CTLe(StartUpModule.iActiveDoc).GlobalUV.Clone(), StartUpModule.USER_VAR())    'a copy: an overwrite reaches the program's list only through Set
         ' Slot 0 is never used, so the upper bound is also the count.
         iLabelCT = UBound(StartUpModule.CTLe(StartUpModule.iActiveDoc).GlobalUV)
         ReDim Preserve iChanges(iLabelCT)   'need to dim user changes
