@@ -154,10 +154,10 @@ Partial Public Class frmDalleTix
             End If
             ' Type 1 is an editor window and type 2 a terminal.
             If PreviousActiveWindow.Type > 0 Then
-                If iComm_Ct > 0 Then
+                If iComm_Ct > 0 Or (PreviousActiveWindow.Type = 1 And PreviousActiveWindow.Pointer <= iDoc_Ct) Then
                     ' Pump messages until the last terminal window finishes loading; only that
                     ' window is awaited.
-                    While NT(iComm_Ct).bLoading
+                    While iComm_Ct > 0 AndAlso NT(iComm_Ct).bLoading
                         System.Windows.Forms.Application.DoEvents()
                     End While
                     If PreviousActiveWindow.Type = 1 Then
@@ -393,7 +393,7 @@ Partial Public Class frmDalleTix
 
         Call AddNewDocWin(iDoc_Ct, strNewFileName)
 
-        Call LoadProgram(Doc_Win(iDoc_Ct).WinPtr, Doc_Win(iDoc_Ct).Name)
+        Call LoadProgram(iDoc_Ct, Doc_Win(iDoc_Ct).Name)
 
         Dim dtnew As FileInfo = My.Computer.FileSystem.GetFileInfo(Doc_Win(iDoc_Ct).Name)
 

@@ -347,14 +347,14 @@ Partial Public Class frmDalleTix
 				If DrvTyp.LMDTyp > 0 Then
 					Select Case DrvTyp.LMDTyp
 						Case 0, 1, 2, 9, 10, 11
-							btnEncoder.Enabled = True
+							btnEncoder.Visible = True
 							btnHMT.Visible = True
 							btnVarHMT.Visible = True
 							btnHybridTrip.Visible = True
 							btnMAM_HMT.Visible = True
 
 						Case 6, 7, 8
-							btnEncoder.Enabled = True
+							btnEncoder.Visible = True
 							btnHMT.Visible = True
 							btnVarHMT.Visible = True
 							btnHybridTrip.Visible = True
@@ -383,7 +383,7 @@ Partial Public Class frmDalleTix
 				btnAttenOut.Visible = True
 				btnTripOnMainPwrLoss.Visible = True
 				btnConfigAnalog.Visible = False
-				btnEncoder.Enabled = True
+				btnEncoder.Visible = True
 				btnHMT.Visible = False
 				btnVarHMT.Visible = False
 				btnHybridTrip.Visible = False

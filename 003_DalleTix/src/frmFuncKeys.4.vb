@@ -203,6 +203,7 @@ Partial Public Class frmFuncKeys
                 ' With no resolver, external DTDs and entities are not fetched.
                 xr.XmlResolver = Nothing
                 With xr
+                    Try
                     Do While .Read()
                         If .NodeType = XmlNodeType.Element Then
                             strElement = .Name
@@ -290,6 +291,11 @@ Partial Public Class frmFuncKeys
                                                                 ' sum is its position. For "Home" & vbTab & "G0" it
                                                                 ' is 5, giving caption "Home" and command "G0".
                                                                 iSeperator += InStr(1, strFuncContents, Chr(149))
+                                                                If iSeperator = 0 Then
+                                                                    ' As in the INI branch, a key with neither separator aborts the fill.
+                                                                    MDMsgBox("""" & iFileNum.Name & """ is Corrupt!" & vbCrLf & "Please try again.", MsgBoxStyle.Exclamation, "", False, "")
+                                                                    Exit Sub
+                                                                End If
                                                                 .Nodes(strWinName).Nodes(strGroup).Nodes.Add(strFunc, ("F" & iBtnGrp.ToString & ": ") & Mid(strFuncContents, 1, iSeperator - 1))
 
                                                                 If Len(strFuncContents) > 0 Then
@@ -315,7 +321,9 @@ Partial Public Class frmFuncKeys
                             End Select
                         End If
                     Loop
-                    .Close()
+                    Finally
+                        .Close()        'also when the read throws or the fill ends early
+                    End Try
                 End With
             ElseIf iFileNum.Extension.ToLower = ".ltm" Then 'Get data from an INI file
                 strSecName = "MDRIVE PROGRAMMER VERSION"
@@ -475,14 +483,14 @@ Partial Public Class frmFuncKeys
     Private Sub CutText(ByRef CapCont As TextBox)
         'Cut Function Key Contents
         Clipboard.Clear()
-        Clipboard.SetText(CapCont.Text)
+        If CapCont.Text.Length > 0 Then Clipboard.SetText(CapCont.Text)     'SetText refuses empty text
         CapCont.Text = ""
     End Sub
 
     Private Sub CopyText(ByRef CapCont As TextBox)
         'Copy Function Key Contents Text
         Clipboard.Clear()
-        Clipboard.SetText(CapCont.Text)
+        If CapCont.Text.Length > 0 Then Clipboard.SetText(CapCont.Text)
     End Sub
 
     ''' <summary>

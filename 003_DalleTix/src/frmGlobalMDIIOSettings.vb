@@ -430,6 +430,7 @@ Public Class frmGlobalMDIIOSettings
             iType = iGet_Type(CType(sender, ComboBox))
 
             If iType >= 0 Then
+                lValid = lValid Or CLng(2 ^ iIO)
 
                 Select Case iIO
                     Case 1

@@ -191,11 +191,11 @@ Partial Public Class frmMotionAnalyzer
         dStepTimeSlew = dTimeSlew / 256
         dStepTimeDecel = dTimeDecel / 256
 
-        ' The start velocity is VI with the sign of the move when VS is zero, and VS otherwise.
+        ' The start velocity is VI when VS is zero, and VS otherwise, with the sign of the move.
         If dPosErr = 0 Then                                 'get V at 0 time
             dVel = dVI * dDistPls
         Else
-            dVel = dPosErr
+            dVel = dPosErr * dDistPls
         End If
 
         dDistance = dVelErr                                 '  get the values and clear them
@@ -345,15 +345,15 @@ Partial Public Class frmMotionAnalyzer
                 For MotTmrCntr = 0 To 255
                     If Not bCrossOver Then
                         ' Position against time is built up as x += v*dt + a*dt^2/2 for each step.
-                        dDistance += dVel * dStepTimeAccel + iDTable(iADPtr) * dStepTimeAccel ^ 2 / 2
+                        dDistance += dVel * dStepTimeAccel + iATable(iADPtr) * dStepTimeAccel ^ 2 / 2 * dDistPls
                     Else
-                        dDistance += dVel * dStepTimeDecel + iDTable(iADPtr) * dStepTimeDecel ^ 2 / 2
+                        dDistance += dVel * dStepTimeAccel - iDTable(iADPtr) * dStepTimeAccel ^ 2 / 2 * dDistPls
                     End If
 
                     If Not bCrossOver Then
                         dVel += iATable(iADPtr) * dStepTimeAccel * dDistPls
                     Else
-                        dVel -= iDTable(iADPtr) * dStepTimeDecel * dDistPls
+                        dVel -= iDTable(iADPtr) * dStepTimeAccel * dDistPls
                     End If
 
                     iADPtr += 1
@@ -379,8 +379,8 @@ Partial Public Class frmMotionAnalyzer
 
                 iADPtr = 0                                                  'point to the decel tables
                 For MotTmrCntr = MotTmrCntr To 255 + MotTmrMaxCt
-                    dDistance += dVel * dStepTimeDecel + iDTable(iADPtr) * dStepTimeDecel ^ 2 / 2
-                    dVel -= dStepVelDecel
+                    dDistance += dVel * dStepTimeDecel - iDTable(iADPtr) * dStepTimeDecel ^ 2 / 2 * dDistPls
+                    dVel -= iDTable(iADPtr) * dStepTimeDecel * dDistPls
 
                     ' The position is clamped at the target so that accumulated steps cannot plot
                     ' past the end of the move.

@@ -168,9 +168,8 @@ Public Class frmSetShaftFlat
                                                 'Wait until done moving!
                                                 bMV = True
                                                 ' Polls "pr mv" every 300 ms until the reply reads
-                                                ' 0. If bSendComm returns False, bMV keeps its last
-                                                ' value and polling goes on. Press Done to leave the
-                                                ' loop.
+                                                ' 0, or until bSendComm returns False. Press Done to
+                                                ' leave the loop.
                                                 Do While bMV
                                                     If IsDisposed Then Exit Sub     'Done was pressed
                                                     iMovingPos = iMovingPos + 1
@@ -184,7 +183,7 @@ Public Class frmSetShaftFlat
                                                         ' non-numeric reply gives Val = 0, so the wait ends.
                                                         bMV = Val(Mid(strSF_Response, InStr(strSF_Response, vbCr) + 1)) <> 0
                                                     Else
-
+                                                        bMV = False     'the link is lost
                                                     End If
                                                 Loop
                                                 If bSendComm("pr c1" & vbCr, iDelay) Then
@@ -204,10 +203,11 @@ Public Class frmSetShaftFlat
                                                     If bSendComm("fs=" & iShaftFlat.ToString & vbCr, 1000) Then
                                                         If bSendComm("pr fs" & vbCr, iDelay) Then
                                                             iFS = Val(Mid(strSF_Response, InStr(strSF_Response, vbCr) + 1))
-                                                            ' Stage 3 is reached only when the read-back matches
-                                                            ' exactly what was written. Any break in the chain
-                                                            ' leaves iStage at 2 with btnNext disabled.
-                                                            If iFS = iShaftFlat Then
+                                                            ' Stage 3 is reached only when the drive answered and
+                                                            ' its read-back matches exactly what was written. Any
+                                                            ' break in the chain leaves iStage at 2 with btnNext
+                                                            ' disabled.
+                                                            If iFS = iShaftFlat And strSF_Response.Length > 0 Then
                                                                 iStage = 3
                                                             End If
                                                         End If

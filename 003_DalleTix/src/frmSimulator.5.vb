@@ -440,10 +440,10 @@ Partial Public Class frmSimulator
                                                                         End If
                                                                     Case "pn"
                                                                         Select Case Doc_Win(iSimActDoc).Device
-                                                                            Case MDI_58 : sPrtData = "MDI"
-                                                                            Case MAI_58 : sPrtData = "MAI"
-                                                                            Case LMDXM_58 : sPrtData = "LMDxM"
-                                                                            Case LMDAM_58 : sPrtData = "LMDAM"
+                                                                            Case MDI_58 : sPrtData = sPrtData & "MDI"
+                                                                            Case MAI_58 : sPrtData = sPrtData & "MAI"
+                                                                            Case LMDXM_58 : sPrtData = sPrtData & "LMDxM"
+                                                                            Case LMDAM_58 : sPrtData = sPrtData & "LMDAM"
                                                                         End Select
                                                                         sPrtData = sPrtData & " Simulator"
                                                                     Case "s1", "s2", "s3", "s4", "s5", "s9", "s10", "s11", "s12"
@@ -467,9 +467,9 @@ Partial Public Class frmSimulator
                                                                         TempStr = TempStr & sTemp
                                                                         sTemp = "0000" : iTemp = DatePart(DateInterval.Day, Today)
                                                                         TempStr = TempStr & Strings.Right(sTemp & iTemp.ToString, 4)
-                                                                        sPrtData = TempStr
+                                                                        sPrtData = sPrtData & TempStr
                                                                     Case "tb"
-                                                                        sPrtData = TBL(iPtr).ToString
+                                                                        sPrtData = sPrtData & CTLe(iSimActDoc).strReadSet_Var(True, fdFoundField.Field)      'where TB keeps its operands
                                                                     Case "uv"
                                                                         ' UV lists program variables as "name = value", then
                                                                         ' global ones marked " G " and local ones marked " L
@@ -709,7 +709,7 @@ Partial Public Class frmSimulator
                                                                         Set_USER_Error("PREV_DFND", "Trying to set multiple inputs to the same type")
                                                                     End If
                                                                 Case 4  'IO#5 can be set as an Analog Input
-                                                                    If (GetValResult.Value <> 9.0#) Or (GetValResult.Value <> 10.0#) Then  'OK add Analog In
+                                                                    If (GetValResult.Value = 9.0#) Or (GetValResult.Value = 10.0#) Then  'OK add Analog In
                                                                         INPS(iIOP).Type = CInt(GetValResult.Value)
                                                                         INPT(CInt(GetValResult.Value)) = iIOP
                                                                         INPL(iIOP) = 0
@@ -894,7 +894,7 @@ Partial Public Class frmSimulator
                                                             ' when the type is free the same way. Types 21, 24
                                                             ' and 25 are accepted only on MAI_58. On other
                                                             ' devices no operand has any effect.
-                                                            Case 0 : iIOP = CInt(Val(Mid(TempVar, 2)))
+                                                            Case 0 : iIOP = CInt(Val(Mid(TempVar, 2))) : iOpVal = CInt(GetValResult.Value)
                                                                 Select Case iIOP - 1
                                                                     Case 0, 1, 2, 3, 8, 9, 10, 11
                                                                         iOpVal = CInt(GetValResult.Value)  'iOpVal = Value after First Comma
@@ -924,7 +924,7 @@ Partial Public Class frmSimulator
                                                                                 Set_USER_Error("NOT_IO_TYP", "Trying to set output to Illegal Type")
                                                                         End Select
                                                                     Case 4  'IO#5 can be set as an Analog Input
-                                                                        If (iOpVal <> 9.0#) Or (iOpVal <> 10.0#) Then  'OK add Analog In
+                                                                        If (iOpVal = 9.0#) Or (iOpVal = 10.0#) Then  'OK add Analog In
                                                                             IOS(iIOP).Type = iOpVal : IOT(iOpVal) = iIOP : INPL(iIOP) = 0
                                                                         Else
                                                                             Set_USER_Error("NOT_IO_TYP", "Trying to set Analog In to Illegal Type")

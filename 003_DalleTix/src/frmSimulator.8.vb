@@ -221,9 +221,9 @@ Partial Public Class frmSimulator
                                 iCb = 0                     ' Reset counter.
                                 Do
                                     If bNoDecel = False Then
-                                        fCurPos = fCurPos + fCurVel * TaxisVal + (iDTable(iADPtr) * TaxisVal ^ 2) / 2#
+                                        fCurPos = fCurPos + fCurVel * TaxisVal + (iATable(iADPtr) * TaxisVal ^ 2) / 2# * iFactor
                                     Else
-                                        fCurPos = fCurPos + fCurVel * TaxisVal + (iDTable(iADPtr) * TaxisVal ^ 2) / 2#
+                                        fCurPos = fCurPos + fCurVel * TaxisVal - (iDTable(iADPtr) * TaxisVal ^ 2) / 2# * iFactor
                                     End If
 
 

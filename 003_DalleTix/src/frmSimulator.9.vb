@@ -207,7 +207,7 @@ Partial Public Class frmSimulator
         End If
 
         ' Input 6 always uses the fixed name "i6", whichever of the two boxes was clicked, and is
-        ' packed as bit 5.
+        ' packed as bit 5, or as bit 8 on devices 5 and 6, whose bits 4 to 7 are inputs 9 to 12.
         CTLe(iSimActDoc).strReadSet_Var(False, "i6", Format(strVar, ""), True, "", "")
 
         INPL(6) = -bActive
@@ -229,7 +229,7 @@ Partial Public Class frmSimulator
                     For i = 1 To 4
                         iHex = iHex + CInt(INPL(i) * 2 ^ (i - 1))
                     Next i
-                    iHex = iHex + CInt(INPL(6) * 2 ^ 5)
+                    iHex = iHex + CInt(INPL(6) * 2 ^ 8)
                     For i = 9 To 12
                         ' Inputs 9 to 12 land on bits 4 to 7 (2^(9-5) = 16 up to 2^(12-5) = 128),
                         ' so with inputs 1 and 9 on the sum is 1 + 16 = 17.
@@ -301,7 +301,7 @@ Partial Public Class frmSimulator
                     ' Low nibble 1 is the first homing phase; in any other phase the motor is only
                     ' stopped here.
                     If (iHoming_Status And 15) = 1 Then         'wait for iHoming_Dir profile to stop, then set new conditions
-                        iHoming_Status = (iHoming_Status And 15) + 2
+                        iHoming_Status = iHoming_Status + 2
                         Select Case iHome_Type
                             Case 2, 3       'are 2 and 3 wrong? should be 1,4? NO - motion motor dir in => rev, out => fwd
                                 iHoming_Dir = 0

@@ -86,6 +86,17 @@ Public Class AnalyzerTests
     Public Sub AStartAboveVMSlowsToVMFirst()
         Start("MA_VS", "15000", "MA_VM", "10000", "MA_D", "100000")
         Assert.Equal("625", MA.txtDistAccel.Text)                  '15000 × 0.05 − 100000 × 0.05² / 2
+        MA.mnuPosVsTime.PerformClick()
+        Assert.Equal(625.0, MA.chrtMotion.Series(1).Points(256).YValues(0))       'the last point of the first ramp
+    End Sub
+
+    <Fact>
+    Public Sub PositionAgainstTimeFollowsTheRampsOfTheMove()
+        Start("MA_D", "4000000", "MA_GRAPH", "2")
+        Dim Ys = MA.chrtMotion.Series(1).Points.Select(Function(P) P.YValues(0)).ToList     '0 is the point (1, 0) each graph starts with
+        Assert.Equal({"40960", "10240"}, {MA.txtDistAccel.Text, MA.txtDistDecel.Text})
+        Assert.Equal(40960.0, Ys(256))                                  'the accel ramp's 256 points end at its distance
+        Assert.Equal(2, Ys.LongCount(Function(Y) Y = 51200))              'the decel ramp reaches the target at its end only
     End Sub
 
     <Fact>

@@ -105,6 +105,18 @@ Public Class AssistantTests
     End Sub
 
     <Fact>
+    Public Sub EncoderButtonShowsAgainForADriveAfterOneWithoutAnEncoder()
+        Start({"p1.ixt", "1"" LMD_Device=""3", "H"}, {"p2.ixt", "1", "H"})      'an LMD type of the settings file
+        Activate(1)
+        F.mnuAssistant.PerformClick()
+        Assert.False(F.btnEncoder.Visible)
+        F.mnuAssistant.PerformClick()
+        Activate(2)
+        F.mnuAssistant.PerformClick()
+        Assert.True(F.btnEncoder.Visible)
+    End Sub
+
+    <Fact>
     Public Sub StartProgrammingWritesPgAndLabelAndEndProgrammingEndAndReturnWriteTheirs()
         StartAssistant({"p1.mxt", "6", "VA GV = 1"})
         fills.Enqueue(Sub(d As frmStartPgmming)

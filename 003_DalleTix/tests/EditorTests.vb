@@ -96,6 +96,13 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub StartMakesTheEditorThatWasActiveTheActiveProgramAgain()
+        strSetup = " ActiveType=""1"" ActivePointer=""1"""
+        Start(Prog("p1.mxt", "H"), Prog("p2.mxt", "E"))
+        Assert.Equal(1, iActiveDoc)                             'with no terminal open too
+    End Sub
+
+    <Fact>
     Public Sub QuitCancelledKeepsTheProgramOpen()
         Start(Prog("p1.mxt", "H"))
         CTLe(1).rtbEditor.SelectedText = "E"

@@ -193,5 +193,13 @@ Public Class IODialogTests
                         End Sub)
         A.F.btnGlobal_IO.PerformClick()
         Assert.Equal("", strComment)
+        A.fills.Enqueue(Sub(d As frmGlobalMDIIOSettings)
+                            d.cboType2.Text = "ENCAOUT"
+                            d.cboType2.Text = "USER INPUT"          'put right before Set
+                            d.btnSet.PerformClick()
+                            If Not d.IsDisposed Then d.btnCancel.PerformClick()
+                        End Sub)
+        A.F.btnGlobal_IO.PerformClick()
+        Assert.Single(A.msgs)
     End Sub
 End Class

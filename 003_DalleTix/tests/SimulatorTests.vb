@@ -184,7 +184,7 @@ Public Class SimulatorTests
     Public Sub InputsOutputsTripsAndHomingFollowTheBoxes()
         Start("j2io.ixt", "LB START", "IS = 2, 0, 1", "O1 = 1", "TI = 2, ITRIP", "TE = 1", "LB WAIT", "BR WAIT", "LB ITRIP",
               "PR ""I2="", I2, "" IN="", IN, "" I5="", I5", "TT = 100, TTRIP", "TE = 8", "H 1000", "E", "LB TTRIP", "PR ""time""", "RT",
-              "LB HOME", "IS = 1, 1, 1", "HM 1", "LB HOMING", "BR HOMING", "")
+              "LB HOME", "IS = 1, 1, 1", "IS = 3, 3, 1", "HM 1", "LB HOMING", "BR HOMING", "")
         Open(1)
         S.tsbtnRun.PerformClick()
         WaitFor(Function() CTLe(1).iPgmCurLine = 7)
@@ -197,8 +197,11 @@ Public Class SimulatorTests
         S.tscboSelectProgram.SelectedIndex = 5
         S.tsbtnRun.PerformClick()
         WaitFor(Function() iHoming_Status = 1 AndAlso lCurVel < 0) 'towards the home switch at VM
+        Raise(S.ckbI3, "OnClick", EventArgs.Empty)                                  'a limit first: turned round
+        Assert.Equal(&H91, iHoming_Status)
+        Raise(S.ckbI3, "OnClick", EventArgs.Empty)
         Raise(S.ckbI1, "OnClick", EventArgs.Empty)                                  'found: back at VI
-        Assert.Equal(2, iHoming_Status)
+        Assert.Equal(&H92, iHoming_Status)                      'the limit's flags kept
         WaitFor(Function() lCurVel > 0)
         Raise(S.ckbI1, "OnClick", EventArgs.Empty)                                  'left again: home
         Assert.Equal(0, iHoming_Status)
@@ -207,6 +210,8 @@ Public Class SimulatorTests
         WaitFor(Function() Now > tHomed)
         Assert.Equal(strP, CTLe(1).strReadSet_Var(True, "p"))  'homed: P stays put
         S.tsbtnStop.PerformClick()
+        Keys("IS = 5, 3" & vbCr)                                'the analog input takes 9 or 10 only
+        Assert.EndsWith("Trying to set Analog In to Illegal Type", S.txtErrorMsg.Text)
     End Sub
 
     <Fact>
@@ -282,12 +287,19 @@ Public Class SimulatorTests
         Open()
         Raise(S.ckbIO10, "OnClick", EventArgs.Empty)
         Assert.Equal({"1", "0", "32"}, {"I10", "I1", "IN"}.Select(Function(V) CTLe(1).strReadSet_Var(True, V)))
+        Raise(S.ckbIO6, "OnClick", EventArgs.Empty)                 'the index input is none of inputs 9 to 12
+        Assert.Equal("2", CTLe(1).strReadSet_Var(True, "IH"))
         S.nudIO5.Value = 2.5D
         S.AddToWatchArray("I5")
         S.lvWatchList.Items(0).Selected = True
         strAnswer = "0"
         Raise(S.lvWatchList, "OnDoubleClick", EventArgs.Empty)  '"I5=0" reads the analog box
         Assert.Equal("512", CTLe(1).strReadSet_Var(True, "I5"))
+        Keys("S5 = 10, 1" & vbCr & "S5 = 3, 1" & vbCr & "TB 7" & vbCr)
+        Assert.EndsWith("Trying to set Analog In to Illegal Type", S.txtErrorMsg.Text)
+        S.txtPrintConsole.Clear()
+        Keys("PR S5, "" "", TB, "" "", PN" & vbCr)
+        Assert.Equal("10, 1, 0 7 MDI Simulator" & vbCrLf, S.txtPrintConsole.Text.TrimStart)
     End Sub
 
     <Fact>
@@ -322,5 +334,20 @@ Public Class SimulatorTests
         F.tsbtnErrorList.PerformClick()
         Assert.True(EL.IsDisposed)
         Assert.False(F.mnuErrList.Checked)
+    End Sub
+    <Fact>
+    Public Sub APositionGraphRampsWithTheAccelerationOfTheMove()
+        Start("g.ixt", "LB GO", "A = 20000", "D = 20000", "SL 5000", "H 200", "SL 0", "H", "E",
+              "LB STEEP", "A = 20000", "D = 20000000", "SL 5000", "H 200", "SL 0", "H", "E", "")
+        Open()
+        S.cboGraphType.SelectedIndex = 3                        'position against time
+        Dim Ramp = Function(iLabel As Integer)
+                       S.tscboSelectProgram.SelectedIndex = iLabel
+                       S.tsbtnRun.PerformClick()
+                       WaitFor(Function() CTLe(1).bPgmStopped)
+                       Dim Ys = S.Chart1.Series.Cast(Of DataVisualization.Charting.Series).SelectMany(Function(Sr) Sr.Points).Select(Function(P) P.YValues(0)).Take(6).ToList
+                       Return Ys.Select(Function(Y) Y - Ys(0)).ToList
+                   End Function
+        Assert.Equal(Ramp(1), Ramp(2))                          'the deceleration has no part in the ramp up
     End Sub
 End Class

@@ -248,6 +248,30 @@ Public Class TerminalTests
     End Sub
 
     <Fact>
+    Public Sub FunctionKeysCopyAnEmptyFieldAndReportAStoredKeyWithNoSeparator()
+        StartDrive()
+        Start({"Port=""7"" F1=""Ver&#9;PR VR"" F2=""PR VR"""})
+        act = Sub(d)
+                  Dim k As frmFuncKeys = d
+                  act = Nothing
+                  k.BeginInvoke(Sub()                   'from the message loop, so that its message box gets answered
+                                    k.txtF0Caption.Text = ""
+                                    For Each A As Action In {Sub() k.copyCap.PerformClick(), Sub() Raise(k.lblMore, "OnClick", EventArgs.Empty)}
+                                        Try
+                                            A()
+                                        Catch ex As Exception
+                                            msgs.Add(ex.GetBaseException.Message)
+                                        End Try
+                                    Next
+                                    k.btnDone.PerformClick()
+                                End Sub)
+              End Sub
+        Click(NT(1).CTLt.btnFunc(0), MouseButtons.Right)
+        Assert.True(Wait(Function() msgs.Count > 0))
+        Assert.Equal({"""DalleTix.ltmx"" is Corrupt!" & vbCrLf & "Please try again."}, msgs)
+    End Sub
+
+    <Fact>
     Public Sub DownloadSendsAProgramAndUploadBringsItBack()
         StartDrive()
         Dim p1 = Path.Combine(dir, "p1.mxt"), p2 = Path.Combine(dir, "p2.mxt"), bad = Path.Combine(dir, "bad.mxt")
@@ -336,14 +360,16 @@ Public Class TerminalTests
     End Sub
 
     <Fact>
-    Public Sub ShaftFlatDoneWhileTheDriveMovesEndsTheRun()
+    Public Sub ShaftFlatDoneOrALostLinkWhileTheDriveMovesEndsTheRun()
         StartDrive()
         Start({"Port=""7"""})
-        Dim strPosted As String = ""
+        Dim strPosted As String = "", bLoseLink As Boolean
         act = Sub(d)
                   Dim s As frmSetShaftFlat = d
-                  If s.rtbFindFlat.Text.Contains("Moving") Then
+                  If s.rtbFindFlat.Text.Contains("Failed!") Then
                       s.btnDone.PerformClick()
+                  ElseIf s.rtbFindFlat.Text.Contains("Moving") Then
+                      If bLoseLink Then StopDrive() Else s.btnDone.PerformClick()
                   ElseIf s.btnNext.Enabled And s.rtbFindFlat.Text <> strPosted Then
                       strPosted = s.rtbFindFlat.Text
                       s.BeginInvoke(New MethodInvoker(AddressOf s.btnNext.PerformClick))     'the watcher goes on meanwhile
@@ -353,5 +379,27 @@ Public Class TerminalTests
         Assert.Empty(msgs)
         Assert.True(ANSI_Win(1).Connected)
         Assert.Equal("pr fs" & vbLf & "0" & vbLf & ">", Cmd(1, "pr fs"))
+        bLoseLink = True : strPosted = ""
+        F.mnuShaftFlatPos.PerformClick()
+        Assert.Equal({"Lost Communications!", "Lost Communications!"}, msgs)      'the poll, then PR C1
+    End Sub
+
+    <Fact>
+    Public Sub ShaftFlatWithASilentDriveReportsTheFailure()
+        StartDrive()
+        Start({"Port=""7"""})
+        Signal("STOP")
+        Dim strEnd As String = ""
+        act = Sub(d)
+                  Dim s As frmSetShaftFlat = d
+                  If s.rtbFindFlat.Text.TrimEnd.EndsWith("Press Done") Or s.rtbFindFlat.Text.Contains("Failed!") Then
+                      strEnd = s.rtbFindFlat.Text
+                      s.btnDone.PerformClick()
+                  ElseIf s.btnNext.Enabled Then
+                      s.btnNext.PerformClick()
+                  End If
+              End Sub
+        F.mnuShaftFlatPos.PerformClick()
+        Assert.EndsWith("Communication Failed!", strEnd.TrimEnd)
     End Sub
 End Class
