@@ -894,10 +894,9 @@ Partial Public Class frmSimulator
                                                             ' when the type is free the same way. Types 21, 24
                                                             ' and 25 are accepted only on MAI_58. On other
                                                             ' devices no operand has any effect.
-                                                            Case 0 : iIOP = CInt(Val(Mid(TempVar, 2))) : iOpVal = CInt(GetValResult.Value)
+                                                            Case 0 : iIOP = CInt(Val(Mid(TempVar, 2))) : iOpVal = CInt(GetValResult.Value)  'iOpVal = Value after First Comma
                                                                 Select Case iIOP - 1
                                                                     Case 0, 1, 2, 3, 8, 9, 10, 11
-                                                                        iOpVal = CInt(GetValResult.Value)  'iOpVal = Value after First Comma
                                                                         Select Case iOpVal
                                                                             Case 0, 1, 2, 3, 4, 5, 6, 7, 8, 11
                                                                                 If (iOpVal = 0) Or (IOT(iOpVal) = 0) Or (IOT(iOpVal) = 16) Then   'Check if iOpVal will be a correct type

@@ -335,6 +335,7 @@ Public Class SimulatorTests
         Assert.True(EL.IsDisposed)
         Assert.False(F.mnuErrList.Checked)
     End Sub
+
     <Fact>
     Public Sub APositionGraphRampsWithTheAccelerationOfTheMove()
         Start("g.ixt", "LB GO", "A = 20000", "D = 20000", "SL 5000", "H 200", "SL 0", "H", "E",
